@@ -1,0 +1,578 @@
+Imports W7MPCL.MyClsIcon
+Imports Microsoft.Win32
+Imports App.Settings
+
+Namespace SmartUninstaller
+Public Class GetUninstallerItems
+
+    Private lvgs, ShortcutPaths As ArrayList
+
+    Private Const UninstallRegKey As String = "SOFTWARE\Microsoft\Windows\CurrentVersion\Uninstall"
+    Private Const UninstallRegKey64 As String = "SOFTWARE\Wow6432Node\Microsoft\Windows\CurrentVersion\Uninstall"
+
+    Private Enum ProgramGroup
+        lvg32bit
+        lvg64bit
+        lvgMicrosoft
+        lvgHotFix
+    End Enum
+
+    Public Sub New()
+        ' The product name must contain a "-", or index (1) throws here in the constructor. For
+        ' example, company "Co" and product "Suite-Cleaner" give
+        ' "Software\Co\Suite\Cleaner\UninstalledItems".
+        regkeyname = "Software\" & Trim(My.AppInfoProvider.Info.CompanyName) & "\" & Trim(CStr(My.AppInfoProvider.Info.ProductName).Split("-"c)(0)) & "\" & Trim(CStr(My.AppInfoProvider.Info.ProductName).Split("-"c)(1)) & "\UninstalledItems"
+    End Sub
+
+    Dim Regkey64 As Boolean = False
+    Dim regkeyname As String
+
+
+    Sub GetUnistallItems(ByVal listViewName As ListView, _
+                         ByVal imageListName As ImageList, ByVal imageListName32 As ImageList)
+        If (W7MPCL.Detect_x86orx64.Detect_x86x64() = "64-bit") Then
+            Regkey64 = True
+        End If
+        ' ShortcutPaths must be filled before any ReadKey call, because FindLnkPathFile searches
+        ' it for every entry.
+        GetLinkPaths()
+        ' The saved list is loaded only when StoredFlagOne is False. When it is True, lvgs may
+        ' stay Nothing, and the AndAlso at the highlight step keeps it from being read.
+        If Not RegistrySettings.StoredFlagOne Then
+            lvgs = GetInstalledPrograms()
+        End If
+
+        Dim regkey As RegistryKey = Nothing
+        'first time checkes the Registry key to view 32-bit programes ending in this file, 
+        'On 64-bit platform 32-bit programes are viewed in wow64 view
+        'On 32-bit platform 32-bit programes that installed in 64-bit platform in wow64 view are viewed 
+        Try
+            regkey = Registry.LocalMachine.OpenSubKey(UninstallRegKey)
+
+        Catch ex As Exception
+        End Try
+        ' Entries read from UninstallRegKey are tagged with Regkey64. Entries from the Wow6432Node
+        ' path are tagged with its inverse, so on a 64-bit system they get "32-bit".
+        If Not regkey Is Nothing Then ReadKey(regkey, listViewName, imageListName, imageListName32, Regkey64)
+
+
+        'second time checkes the Registry key to view the 32-bit programs that installed for current users 
+        Try
+            regkey = Registry.CurrentUser.OpenSubKey(UninstallRegKey)
+
+        Catch ex As Exception
+        End Try
+        If Not regkey Is Nothing Then ReadKey(regkey, listViewName, imageListName, imageListName32, Regkey64)
+
+        If Regkey64 Then
+            'third time checkes the Registry key to view the 64-bit programs 
+            Try
+                regkey = Registry.LocalMachine.OpenSubKey(UninstallRegKey64)
+            Catch ex As Exception
+            End Try
+            If Not regkey Is Nothing Then ReadKey(regkey, listViewName, imageListName, imageListName32, Not Regkey64)
+        End If
+
+    End Sub
+
+    Private Sub ReadKey(ByVal regKey As RegistryKey, ByVal listViewName As ListView, _
+                      ByVal imageListName As ImageList, ByVal imageListName32 As ImageList, ByVal CurrentStateIs64 As Boolean)
+
+        Dim listviewitemData As ListViewItem
+        Dim Registry As String() 'that save each rows for addig to the ListView 
+        Dim ResolvedPicPath As String = "" 'that save path file icons
+        Dim BigDefaultIcon, DefaultIcon As System.Drawing.Icon
+        Dim GroupNameStr As String
+        Dim ParentRegKey As RegistryKey
+        Dim EstimatedSize As Long
+        Dim IsHotFix, IsMicrosoft As Boolean
+
+        Try
+
+            For Each rkeyName As String In regKey.GetSubKeyNames()
+                ResolvedPicPath = ""
+                BigDefaultIcon = Nothing
+                DefaultIcon = Nothing
+
+                ' A fresh 15-slot array for each subkey, so no column value carries over from the
+                ' previous entry. Every slot becomes a ListView column: 0 name, 1 location, 2
+                ' size, 3 date, 4 publisher, 10 uninstall command, 12 parent key, 13 subkey name,
+                ' 14 bitness.
+                ReDim Registry(0 To 14)
+                GroupNameStr = ""
+
+                ' Each subkey has its own Try, so one unreadable entry is skipped without ending
+                ' the loop.
+                Try
+                    'Open Regkey And Get key value from Registry 
+                    ParentRegKey = regKey.OpenSubKey(rkeyName)
+                    ' Subkeys without any values are skipped.
+                    If ParentRegKey.GetValueNames.Length > 0 Then
+                        Registry(0) = ParentRegKey.GetValue("DisplayName", "")
+
+                        ' When there is no DisplayName, the subkey name is shown instead.
+                        If Registry(0) = "" Then
+                            Registry(0) = rkeyName
+                        End If
+
+                        ' Entries whose only name is a GUID are not listed.
+                        If W7MPCL.MatchExtractGUID.MatchGUID(Registry(0)) Then
+                            Continue For
+                        End If
+                        ' The match is case-insensitive, so any name containing "hotfix", "kb" or
+                        ' "update" is treated as a hotfix.
+                        IsHotFix = Registry(0).ToLower.Contains("hotfix") OrElse Registry(0).ToLower.Contains("kb") OrElse Registry(0).ToLower.Contains("update")
+                        If IsHotFix Then
+                            ' When StoredFlagTwo is False, hotfix entries are not listed at all.
+                            If Not RegistrySettings.StoredFlagTwo Then
+                                Continue For
+                            Else
+                                GroupNameStr = ProgramGroup.lvgHotFix.ToString
+                            End If
+                        End If
+
+                        Registry(10) = ParentRegKey.GetValue("UninstallString", "")
+
+                        ' An entry with no uninstall command is dropped, unless its key name is a
+                        ' GUID. A GUID key gets an msiexec command built from it, e.g.
+                        ' "msiexec.exe /I{guid}".
+                        If Registry(10) = "" Then
+                            If W7MPCL.MatchExtractGUID.MatchGUID(rkeyName) Then
+                                Registry(10) = "msiexec.exe /I" & rkeyName
+                            Else
+                                Continue For
+                            End If
+                        End If
+
+                        'For getting install date if has icon or path of program
+                        Dim shc As W7MPCL.Shortcut.ShortcutArguments = Nothing
+                        Try
+
+                            Registry(1) = ParentRegKey.GetValue("InstallLocation", "")
+                            ' A location containing "users" is cleared. The path then comes from
+                            ' DisplayIcon, the shortcut, or the uninstall command instead.
+                            If Registry(1) <> "" AndAlso CStr(Registry(1)).ToLower.Contains("users") Then
+                                Registry(1) = ""
+                            End If
+                            Dim LnkFile As String = FindLnkPathFile(Registry(0))
+                            'Get DateFolder From lnk file for finding install date
+                            If LnkFile <> "" Then
+                                shc = W7MPCL.Shortcut.GetShortcutArgs(LnkFile)
+                            End If
+
+                            If Registry(1) = "" Then
+
+                                If ParentRegKey.GetValue("DisplayIcon", "") <> "" Then
+                                    'it's size in registry mayby be long
+                                    Registry(1) = ParentRegKey.GetValue("DisplayIcon", "")
+                                ElseIf shc.WorkingDirectory <> "" Then
+                                    Registry(1) = shc.WorkingDirectory
+                                ElseIf shc.Path <> "" Then
+                                    Registry(1) = System.IO.Path.GetDirectoryName(shc.Path)
+                                Else
+                                    If Not W7MPCL.MatchExtractGUID.MatchGUID(rkeyName) Then
+                                        If CheckAppPathIfExist(Registry(10)) <> "" Then
+                                            Registry(1) = CheckAppPathIfExist(Registry(10))
+                                        End If
+                                    End If
+                                End If
+                            End If
+                        Catch ex As Exception
+                        End Try
+
+                        'if program already exist in other location
+                        If LVSearchProgramName(listViewName, Registry(0), Registry(1)) Then Continue For
+                        ' A missing EstimatedSize becomes 0 before it is formatted.
+                        EstimatedSize = 0
+                        EstimatedSize = ParentRegKey.GetValue("EstimatedSize", 0)
+                        Registry(2) = W7MPCL.FormatUnit.GetFormatedKB(EstimatedSize)
+
+                        Registry(3) = ParentRegKey.GetValue("InstallDate", "")
+
+                        If Registry(3) <> "" Then
+                            Try
+                                ' For example, "20140315" is parsed and shown as a short date. If
+                                ' parsing fails, the raw value stays, so the folder-date fallback
+                                ' below only runs when InstallDate was missing.
+                                Registry(3) = DateTime.ParseExact(Registry(3), "yyyyMMdd", System.Globalization.CultureInfo.InstalledUICulture).ToShortDateString
+                            Catch ex As Exception
+                            End Try
+                        End If
+
+                        If Registry(3) = "" Then
+                            If Registry(1) <> "" Then
+                                Try
+                                    Dim ditT As New IO.DirectoryInfo(Registry(1))
+                                    ' The folder creation date is used when the registry gives no
+                                    ' install date.
+                                    Registry(3) = ditT.CreationTime.Date 'folder create date
+                                Catch ex As Exception
+                                End Try
+                            End If
+                        End If
+
+                        'End For getting install date if has icon or path of program
+
+                        Registry(4) = ParentRegKey.GetValue("Publisher", "")
+                        Registry(5) = ParentRegKey.GetValue("URLInfoAbout", "")
+
+                        IsMicrosoft = (Registry(5) <> "" AndAlso Registry(5).ToLower.Contains("microsoft.com")) _
+                            OrElse (Registry(0) <> "" AndAlso Registry(0).ToLower.Contains("microsoft.com"))
+                        If IsMicrosoft Then
+                            ' When StoredFlagThree is False, Microsoft entries are dropped, unless
+                            ' they are hotfixes. A hotfix keeps its hotfix group, because
+                            ' GroupNameStr is only set here when still empty.
+                            If Not RegistrySettings.StoredFlagThree AndAlso Not IsHotFix Then
+                                Continue For
+                            End If
+                            If GroupNameStr = "" Then GroupNameStr = ProgramGroup.lvgMicrosoft.ToString
+                        End If
+
+                        Registry(6) = ParentRegKey.GetValue("Version", "")
+                        Registry(7) = ParentRegKey.GetValue("Language", "")
+                        ' Column 8 keeps the raw InstallDate value, while column 3 holds the
+                        ' formatted or fallback date.
+                        Registry(8) = ParentRegKey.GetValue("InstallDate", "")
+                        Registry(9) = ParentRegKey.GetValue("Comments", "")
+
+                        Registry(11) = ""
+                        Registry(12) = regKey.ToString
+                        Registry(13) = rkeyName
+
+                        If CurrentStateIs64 Then
+                            Registry(14) = "64-bit"
+                            If GroupNameStr = "" Then GroupNameStr = ProgramGroup.lvg64bit.ToString
+                        Else
+                            Registry(14) = "32-bit"
+                            If GroupNameStr = "" Then GroupNameStr = ProgramGroup.lvg32bit.ToString
+                        End If
+
+
+                        '**********Open Registry Icon
+                        Try
+                            Dim LocationS As String = ParentRegKey.GetValue("DisplayIcon", "")
+                            If LocationS <> "" Then
+                                ' DisplayIcon has the form "path,index". Only the part before the
+                                ' comma is kept, e.g. "C:\App\app.exe,0" becomes "C:\App\app.exe".
+                                ' It is used only if that file exists.
+                                Dim array1() As String = LocationS.Split(","c)
+                                LocationS = array1(0)
+                                If System.IO.File.Exists(LocationS) Then
+                                    ResolvedPicPath = LocationS
+                                End If
+                            End If
+
+                            ' Icon sources are tried in this order: DisplayIcon, then a GUID
+                            ' lookup, then the shortcut icon, then the shortcut target, then the
+                            ' largest exe in the install folder.
+                            If ResolvedPicPath = "" Then
+                                If W7MPCL.MatchExtractGUID.MatchGUID(Registry(13)) Then
+                                    'For guid 
+                                    ResolvedPicPath = FindIcon(Registry(13))
+                                End If
+                            End If
+
+                            If ResolvedPicPath = "" AndAlso shc.IconPath <> "" Then
+                                'For Icon of shortcut
+                                ResolvedPicPath = shc.IconPath
+                            End If
+
+                            If ResolvedPicPath = "" AndAlso shc.Path <> "" Then
+                                ResolvedPicPath = shc.Path
+                            End If
+
+                            If ResolvedPicPath = "" AndAlso Registry(1) <> "" AndAlso IO.Directory.Exists(Registry(1)) Then
+                                ResolvedPicPath = GetFirstInstalledExe(Registry(1))
+                            End If
+                        Catch ex As Exception
+                        End Try
+
+                        '*************End of Open Registry and Icon
+
+                        If ResolvedPicPath <> "" Then
+                            Try
+                                DefaultIcon = GetDefaultIcon(ResolvedPicPath, IconSize.SmallIcon, "")
+                                BigDefaultIcon = GetDefaultIconByDPI(ResolvedPicPath, "")
+
+                            Catch ex As Exception
+                            End Try
+                        End If
+
+                        listviewitemData = New ListViewItem(Registry)
+
+                        ' Both image lists get an icon at the same time, so they stay the same
+                        ' length and the index taken from imageListName32 is also valid in
+                        ' imageListName. Entries with no icon use image 0, so the lists must
+                        ' already hold a placeholder at index 0.
+                        If Not BigDefaultIcon Is Nothing AndAlso Not DefaultIcon Is Nothing Then
+                            imageListName.Images.Add(BigDefaultIcon)
+                            imageListName32.Images.Add(DefaultIcon)
+                            listviewitemData.ImageIndex = imageListName32.Images.Count - 1
+                        Else
+                            listviewitemData.ImageIndex = 0
+
+                        End If
+
+                        ' Entries missing from the saved list are highlighted, but only when a
+                        ' saved list exists and is not empty. On a first run nothing is marked.
+                        ' The check is on the lowercased name, which is the same form
+                        ' GetInstalledPrograms stores.
+                        If Not RegistrySettings.StoredFlagOne AndAlso lvgs.Count > 0 Then
+                            If Not lvgs.Contains(Registry(0).ToLower) Then
+                                SetItemForeColor(listviewitemData, True)
+                            End If
+                        End If
+                        ' Group keys must match the ProgramGroup names, such as "lvg32bit". If no
+                        ' group has that key, the item is added ungrouped.
+                        listviewitemData.Group = listViewName.Groups(GroupNameStr)
+
+                        listViewName.Items.Add(listviewitemData)
+
+                    End If
+                Catch ex As Exception
+
+                End Try
+            Next
+
+        Catch ex As Exception
+        End Try
+    End Sub
+
+    '****************** check exist program in Listview
+    Private Function LVSearchProgramName(ByVal listViewName As ListView, ByVal item1 As String, ByVal item2 As String) As Boolean
+        For Each r As ListViewItem In listViewName.Items
+            ' Two rows count as the same program only when name and location match exactly,
+            ' including case.
+            If r.Text = item1 AndAlso r.SubItems.Item(1).Text = item2 Then
+                Return True
+            End If
+        Next
+        Return False
+    End Function
+
+   Public Sub SetItemColorForAllProgram(ByVal ListViewName As ListView)
+        Try
+            If Not RegistrySettings.StoredFlagOne Then
+                lvgs = GetInstalledPrograms()
+                For Each item As ListViewItem In ListViewName.Items
+                    ' The highlight is recomputed from the saved list. When StoredFlagOne is True,
+                    ' every highlight is cleared instead.
+                    SetItemForeColor(item, Not lvgs.Contains(item.Text.ToLower()))
+                Next
+            Else
+                For Each item As ListViewItem In ListViewName.Items
+                    SetItemForeColor(item, False)
+                Next
+            End If
+        Catch ex As Exception
+        End Try
+    End Sub
+
+    Private Sub SetItemForeColor(ByVal item As ListViewItem, ByVal markAsdifferentColor As Boolean)
+        If markAsdifferentColor Then
+            item.BackColor = System.Drawing.Color.Red
+            item.ForeColor = System.Drawing.Color.White
+        Else
+            item.BackColor = System.Drawing.SystemColors.Window
+            item.ForeColor = System.Drawing.SystemColors.ControlText
+        End If
+    End Sub
+
+    Public Sub WriteInstalledPrograms(ByVal ListViewName As ListView)
+        Try
+            ' The key is deleted first, so programs no longer in the list disappear from the saved
+            ' set. Each program is stored as a value name with empty data. Duplicate names
+            ' collapse into one value.
+            Registry.CurrentUser.DeleteSubKey(regkeyname, False)
+
+        Catch ex As Exception
+        End Try
+
+        Try
+            Dim regKey As RegistryKey = Registry.CurrentUser.CreateSubKey(regkeyname)
+            For Each item As ListViewItem In ListViewName.Items
+                regKey.SetValue(item.Text, "")
+            Next
+        Catch ex As Exception
+        End Try
+    End Sub
+
+    ' use it for deleting a program from collection when uninstalled.
+    Public Sub DeleteRegWritedItem(ByVal UninstalledProgramName As String)
+        Try
+            Dim regKey As RegistryKey = Registry.CurrentUser.OpenSubKey(regkeyname, True)
+            ' A name that is not present is ignored. If the key itself is missing, regKey is
+            ' Nothing and the exception is swallowed.
+            regKey.DeleteValue(UninstalledProgramName, False)
+        Catch ex As Exception
+        End Try
+    End Sub
+
+    Public Function GetInstalledPrograms() As ArrayList
+        Dim installedPrograms As New ArrayList
+        Try
+            Dim regKey As RegistryKey = Registry.CurrentUser.OpenSubKey(regkeyname)
+            ' A missing key leaves regKey as Nothing, and an empty list is returned. The unnamed
+            ' default value is skipped.
+            For Each rkeyvalue As String In regKey.GetValueNames()
+                If rkeyvalue <> "" Then
+                    installedPrograms.Add(rkeyvalue.ToLower)
+                End If
+            Next
+
+        Catch ex As Exception
+        End Try
+        Return installedPrograms
+    End Function
+
+    Private Function GetFirstInstalledExe(ByVal installedPath As String) As String
+        ' Only the top folder is searched. The largest exe by file size wins, and on a tie the
+        ' first one found is kept.
+        If IO.Directory.GetFiles(installedPath, "*.exe").Length > 0 Then
+            Dim cFile As String = ""
+            For Each fName As String In IO.Directory.GetFiles(installedPath, "*.exe")
+                If cFile <> "" Then
+                    Dim ofi As New IO.FileInfo(fName)
+                    Dim cFileOfi As New IO.FileInfo(cFile)
+                    If ofi.Length > cFileOfi.Length Then
+                        cFile = fName
+                    End If
+                Else
+                    cFile = fName
+                End If
+            Next
+            Return cFile
+        End If
+        Return ""
+    End Function
+
+    ''' <summary>
+    ''' The five locations are scanned in order. The first subkey whose DefaultIcon value contains
+    ''' the given text, ignoring case, is returned as it is.
+    ''' </summary>
+    Private Function FindIcon(ByVal displayname As String) As String
+        Dim regkeys(4) As RegistryKey
+        regkeys(0) = Registry.ClassesRoot.OpenSubKey("Applications")
+        regkeys(1) = Registry.LocalMachine.OpenSubKey("SOFTWARE\Microsoft\Windows\CurrentVersion\Explorer\FileExts")
+        regkeys(2) = Registry.CurrentUser.OpenSubKey("SOFTWARE\Microsoft\Windows\CurrentVersion\Explorer\FileExts")
+        regkeys(3) = Registry.LocalMachine.OpenSubKey("SOFTWARE\Microsoft\Windows\CurrentVersion\Explorer\ComDlg32\OpenSaveMRU")
+        regkeys(4) = Registry.CurrentUser.OpenSubKey("SOFTWARE\Microsoft\Windows\CurrentVersion\Explorer\ComDlg32\OpenSaveMRU")
+        For c As Byte = 0 To 4
+            If Not regkeys(c) Is Nothing AndAlso regkeys(c).GetSubKeyNames.Length > 0 Then
+                For Each skName As String In regkeys(c).GetSubKeyNames
+                    Dim regkey As RegistryKey = regkeys(c).OpenSubKey(skName)
+                    Dim DisplayIcon As String = regkey.GetValue("DefaultIcon", "")
+                    If DisplayIcon <> "" Then
+                        If DisplayIcon.ToLower.Contains(displayname.ToLower) Then
+                            Return DisplayIcon
+                        End If
+                    End If
+
+                Next
+            End If
+        Next
+        Return ""
+    End Function
+
+    Private Sub GetLinkPaths()
+        ShortcutPaths = New ArrayList
+        ' SpecialFolder.StartMenu is the current user's Start Menu, and the second root lies under
+        ' it, so paths can appear twice. That only repeats entries, since FindLnkPathFile returns
+        ' the first match.
+        Dim allUsersStartMenuPath As String = (System.Environment.GetFolderPath(Environment.SpecialFolder.StartMenu)).ToString
+        GetLinkPath(allUsersStartMenuPath, "*.lnk")
+        Dim CurrentUserspath As String = Environment.ExpandEnvironmentVariables("%APPDATA%") & "\Microsoft\Windows\Start Menu\Programs"
+        GetLinkPath(CurrentUserspath, "*.lnk")
+    End Sub
+
+    Private Sub GetLinkPath(ByVal FullPath As String, ByVal FilePattern As String)
+        Try
+            ' The walk is recursive. An unreadable folder ends the scan of that branch, but files
+            ' already added are kept.
+            For Each itemFile As String In IO.Directory.GetFiles(FullPath, FilePattern)
+                ShortcutPaths.Add(itemFile)
+            Next
+
+            For Each FolderFile As String In IO.Directory.GetDirectories(FullPath)
+                GetLinkPath(FolderFile, FilePattern)
+            Next
+        Catch ex As Exception
+
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' get dir location
+    ''' </summary>
+    Private Function CheckAppPathIfExist(ByVal UninstallString As String) As String
+        Try
+            UninstallString = UninstallString.ToLower()
+            ' Commands that refer to an .inf file never yield a folder.
+            If UninstallString.Contains(".inf") Then Return ""
+            UninstallString = Environment.ExpandEnvironmentVariables(UninstallString)
+            If UninstallString <> "" Then
+                Dim RPos As Byte
+                Dim RParameter As String
+                If (UninstallString.Split(""""c)).Length > 1 Then
+                    RParameter = UninstallString.Split(""""c)(1)
+                Else
+
+                    If UninstallString.Contains("/") Then
+                        RPos = InStr(UninstallString, "/")
+                        RParameter = UninstallString.Substring(1, RPos + 3)
+
+                    ElseIf UninstallString.Contains("-") Then
+                        RPos = InStr(UninstallString, "-")
+                        RParameter = UninstallString.Substring(0, RPos + 2)
+
+                    ElseIf UninstallString.Contains("#") Then
+                        RPos = InStr(UninstallString, "#")
+                        RParameter = UninstallString.Substring(RPos + 3, UninstallString.Length - RPos - 3)
+                        If RParameter.Contains(".exe") Then
+                            RPos = InStr(RParameter, ".exe")
+                            RParameter = RParameter.Substring(RPos - 2)
+                        End If
+                    Else
+                        RParameter = UninstallString
+                    End If
+                End If
+                RParameter = IO.Path.GetDirectoryName(RParameter)
+                'If folder utst is not root
+                If InStr(RParameter, ":\") <> 3 AndAlso InStr(RParameter, ":/") <> 3 AndAlso InStr(RParameter, ".exe") = 2 Then
+                    Return RParameter
+                End If
+
+            End If
+        Catch ex As Exception
+        End Try
+        Return ""
+    End Function
+
+    ''' <summary>
+    ''' A shortcut matches when the lowercased display name contains the shortcut's file name, e.g.
+    ''' "foo editor 2.1" matches "Foo Editor.lnk". Shortcuts whose name contains "uninst" are never
+    ''' used.
+    ''' </summary>
+    Private Function FindLnkPathFile(ByVal item1 As String) As String
+        If item1 <> "" Then
+            Try
+                For Each rowString As String In ShortcutPaths
+                    Try
+                        Dim onlyProgramName As String = IO.Path.GetFileNameWithoutExtension(rowString).ToLower
+                        item1 = item1.ToLower
+                        If Not onlyProgramName.Contains("uninst") Then
+                            If item1.Contains(onlyProgramName) Then
+                                Return rowString
+                            End If
+                        End If
+                    Catch ex As Exception
+                    End Try
+                Next
+            Catch ex As Exception
+            End Try
+        End If
+        Return ""
+    End Function
+
+End Class
+End Namespace
