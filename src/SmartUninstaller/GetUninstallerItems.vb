@@ -21,7 +21,7 @@ Public Class GetUninstallerItems
         ' The product name must contain a "-", or index (1) throws here in the constructor. For
         ' example, company "Co" and product "Suite-Cleaner" give
         ' "Software\Co\Suite\Cleaner\UninstalledItems".
-        regkeyname = "Software\" & Trim(My.AppInfoProvider.Info.CompanyName) & "\" & Trim(CStr(My.AppInfoProvider.Info.ProductName).Split("-"c)(0)) & "\" & Trim(CStr(My.AppInfoProvider.Info.ProductName).Split("-"c)(1)) & "\UninstalledItems"
+        regkeyname = "Software\" & Trim(My.Application.Info.CompanyName) & "\" & Trim(CStr(My.Application.Info.ProductName).Split("-"c)(0)) & "\" & Trim(CStr(My.Application.Info.ProductName).Split("-"c)(1)) & "\UninstalledItems"
     End Sub
 
     Dim Regkey64 As Boolean = False

@@ -21,7 +21,7 @@ Public Class frmOption
         RegistrySettings.StoredFlagTwo = Me.ShowHotFixCheckBox.Checked
         ' objFrmMain is shared and must be assigned before OK is clicked, or this throws.
         objFrmMain.GetItems()
-        objFrmMain.objUninstaller.SetItemColorForAllProgram(objFrmMain.isListView1)
+        objFrmMain.objUninstaller.SetItemColorForAllProgram(objFrmMain.lvwPrograms)
         Me.Close()
     End Sub
 

@@ -63,7 +63,7 @@ Module FolderScanner
                                                             Next
                                                             If found = False Then
                                                                 columns(0) = folder
-                                                                size = W7MPCL.FileDirectoryInfo.GetDirectorySize(New System.IO.DirectoryInfo(folder), 0L)
+                                                                size = RegistrySettings.GetDirectorySize(New System.IO.DirectoryInfo(folder))
                                                                 columns(1) = W7MPCL.FormatUnit.GetFormatedByte(size)
                                                                 columns(2) = GetString(12663)
                                                                 item = New ListViewItem(columns)
