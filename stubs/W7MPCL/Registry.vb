@@ -57,9 +57,7 @@ Namespace W7MPCL
         ''' editor where there is one. The text argument is taken as callers pass it.
         ''' </summary>
         Public Shared Sub RegEditJump(ByVal keyPath As String, ByVal text As String)
-            Using key As RegistryKey = Registry.CurrentUser.CreateSubKey("Software\Microsoft\Windows\CurrentVersion\Applets\Regedit")
-                key.SetValue("LastKey", keyPath)
-            End Using
+            MyClsREG_SZ.SetRegValue(Registry.CurrentUser, "Software\Microsoft\Windows\CurrentVersion\Applets\Regedit", "LastKey", keyPath)
             Dim regedit As String = IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.Windows), "regedit.exe")
             If IO.Path.IsPathRooted(regedit) AndAlso IO.File.Exists(regedit) Then Process.Start(regedit)
         End Sub
