@@ -44,6 +44,14 @@ Public MustInherit Class TestBase
     End Sub
 
     ''' <summary>
+    ''' Writes an executable shell script that runs command.
+    ''' </summary>
+    Protected Shared Sub WriteScript(ByVal path As String, ByVal command As String)
+        IO.File.WriteAllText(path, "#!/bin/sh" & vbLf & command & vbLf)
+        Process.Start("chmod", "+x """ & path & """").WaitForExit()
+    End Sub
+
+    ''' <summary>
     ''' Opens the main window as Module_Main's start does; its Load scans the registry.
     ''' </summary>
     Protected Shared Function ShowMain() As frmMain

@@ -10,8 +10,7 @@ Public Class UninstallTests
     ''' </summary>
     Private Function WriteUninstaller(ByVal subKey As String) As String
         Dim script As String = IO.Path.Combine(TempFolder, "uninstall.sh")
-        IO.File.WriteAllText(script, "#!/bin/sh" & vbLf & "rm -r ""$MONO_REGISTRY_PATH/LocalMachine/" & UninstallKey.ToLower().Replace("\", "/") & "/" & subKey & """" & vbLf)
-        Process.Start("chmod", "+x """ & script & """").WaitForExit()
+        WriteScript(script, "rm -r ""$MONO_REGISTRY_PATH/LocalMachine/" & UninstallKey.ToLower().Replace("\", "/") & "/" & subKey & """")
         Return script
     End Function
 
