@@ -14,7 +14,7 @@ Public Class DetailsTests
     Public Sub DetailsShowTheSelectedProgram()
         WriteEntry("AlphaTool", "DisplayName", "Alpha Tool", "Publisher", "Alpha Inc", "UninstallString", "/bin/true")
         WriteEntry("BetaTool", "DisplayName", "Beta Tool", "Publisher", "Beta Inc", "Version", "2.0", "Comments", "Beta comments",
-                   "InstallDate", "20200102", "UninstallString", "/opt/beta/uninstall")
+                   "InstallDate", "20200102", "URLInfoAbout", "https://beta.example/about", "EstimatedSize", 2048, "UninstallString", "/opt/beta/uninstall")
         Using main = ShowMain()
             Dim beta As ListViewItem = SelectRow(main, "Beta Tool")
             Assert.True(WithDialog(Of frmDetails)(AddressOf main.DetailsButton.PerformClick,
@@ -22,7 +22,7 @@ Public Class DetailsTests
                     Assert.Equal(Names(main), details.ProgramsComboBox.Items.Cast(Of String))
                     Assert.Equal(beta.Index, details.ProgramsComboBox.SelectedIndex)
                     Assert.Equal(beta.ImageIndex, details.ProgramIconLabel.ImageIndex)
-                    Assert.Equal({"2.0", "Beta comments", "20200102"}, {details.HelpLink.Text, details.AboutLink.Text, details.UpdateLink.Text})
+                    Assert.Equal({"Beta comments", "https://beta.example/about", "2 MB"}, {details.HelpLink.Text, details.AboutLink.Text, details.UpdateLink.Text})
                     Dim expected = main.lvwPrograms.Columns.Cast(Of ColumnHeader).
                         Select(Function(column) column.Text & "=" & beta.SubItems(column.Index).Text).
                         Where(Function(pair) Not pair.EndsWith("="))

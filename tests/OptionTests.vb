@@ -31,6 +31,15 @@ Public Class OptionTests
     End Sub
 
     <Fact>
+    Public Sub OkOnAFirstRunMarksNothingRed()
+        WriteEntry("OldTool", "DisplayName", "Old Tool", "UninstallString", "/bin/true")
+        Using main = ShowMain()
+            WithDialog(Of frmOption)(AddressOf main.OptionButton.PerformClick, Sub(options) options.OkButton.PerformClick())
+            Assert.DoesNotContain(main.lvwPrograms.Items.Cast(Of ListViewItem), AddressOf IsRed)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub OkSavesTheOptionsRescansAndRecolours()
         SaveListThenAddNewTool()
         WriteEntry("Hotfix", "DisplayName", "Tool Update", "UninstallString", "/bin/true")

@@ -28,9 +28,16 @@ Public Class ScanTests
 
     <Fact>
     Public Sub InstallDateFallsBackToTheLocationFolder()
+        Dim iconFolder As String = IO.Path.Combine(TempFolder, "icon tool")
+        IO.Directory.CreateDirectory(iconFolder)
         WriteEntry("DatelessTool", "DisplayName", "Dateless Tool", "InstallLocation", TempFolder, "UninstallString", "/bin/true")
+        WriteEntry("IconTool", "DisplayName", "Icon Tool", "DisplayIcon", IO.Path.Combine(iconFolder, "tool.exe") & ",0", "UninstallString", "/bin/true")
+        WriteEntry("GoneTool", "DisplayName", "Gone Tool", "DisplayIcon", IO.Path.Combine(TempFolder, "gone/tool.exe"), "UninstallString", "/bin/true")
         Using main = ShowMain()
             Assert.Equal(CStr(IO.Directory.GetCreationTime(TempFolder).Date), Row(main, "Dateless Tool").SubItems(3).Text)
+            Dim iconTool As ListViewItem = Row(main, "Icon Tool")
+            Assert.Equal({iconFolder, CStr(IO.Directory.GetCreationTime(iconFolder).Date)}, {iconTool.SubItems(1).Text, iconTool.SubItems(3).Text})
+            Assert.Equal("", Row(main, "Gone Tool").SubItems(3).Text)
         End Using
     End Sub
 

@@ -41,7 +41,7 @@ Module ConfigUninstallerItems
             Dim mode As String = OperateRegistry.REG_SZ_GetValue(Registry.CurrentUser, configKeyName, "ListViewMode", "")
             ' An empty or unrecognized stored value falls back to LargeIcon.
             Select Case mode
-                Case "Detail"
+                Case "Details"
                     Return View.Details
                 Case "List"
                     Return View.List
@@ -121,9 +121,11 @@ Module ConfigUninstallerItems
 
         ' Any exception here, including a Nothing root key or denied access, is reported as False.
         Try
-            If main_RegKey.OpenSubKey(sub_RegKey) IsNot Nothing Then
-                Return True
-            End If
+            Using subKey As RegistryKey = main_RegKey.OpenSubKey(sub_RegKey)
+                If subKey IsNot Nothing Then
+                    Return True
+                End If
+            End Using
         Catch ex As Exception
         End Try
         Return False

@@ -53,7 +53,10 @@ Public Class GetUninstallerItems
         End Try
         ' Entries read from UninstallRegKey are tagged with Regkey64. Entries from the Wow6432Node
         ' path are tagged with its inverse, so on a 64-bit system they get "32-bit".
-        If Not regkey Is Nothing Then ReadKey(regkey, listViewName, imageListName, imageListName32, Regkey64)
+        If Not regkey Is Nothing Then
+            ReadKey(regkey, listViewName, imageListName, imageListName32, Regkey64)
+            regkey.Close()
+        End If
 
 
         'second time checkes the Registry key to view the 32-bit programs that installed for current users 
@@ -62,7 +65,10 @@ Public Class GetUninstallerItems
 
         Catch ex As Exception
         End Try
-        If Not regkey Is Nothing Then ReadKey(regkey, listViewName, imageListName, imageListName32, Regkey64)
+        If Not regkey Is Nothing Then
+            ReadKey(regkey, listViewName, imageListName, imageListName32, Regkey64)
+            regkey.Close()
+        End If
 
         If Regkey64 Then
             'third time checkes the Registry key to view the 64-bit programs 
@@ -70,7 +76,10 @@ Public Class GetUninstallerItems
                 regkey = Registry.LocalMachine.OpenSubKey(UninstallRegKey64)
             Catch ex As Exception
             End Try
-            If Not regkey Is Nothing Then ReadKey(regkey, listViewName, imageListName, imageListName32, Not Regkey64)
+            If Not regkey Is Nothing Then
+                ReadKey(regkey, listViewName, imageListName, imageListName32, Not Regkey64)
+                regkey.Close()
+            End If
         End If
 
     End Sub
@@ -83,7 +92,7 @@ Public Class GetUninstallerItems
         Dim ResolvedPicPath As String = "" 'that save path file icons
         Dim BigDefaultIcon, DefaultIcon As System.Drawing.Icon
         Dim GroupNameStr As String
-        Dim ParentRegKey As RegistryKey
+        Dim ParentRegKey As RegistryKey = Nothing
         Dim EstimatedSize As Long
         Dim IsHotFix, IsMicrosoft As Boolean
 
@@ -163,8 +172,8 @@ Public Class GetUninstallerItems
                             If Registry(1) = "" Then
 
                                 If ParentRegKey.GetValue("DisplayIcon", "") <> "" Then
-                                    'it's size in registry mayby be long
-                                    Registry(1) = ParentRegKey.GetValue("DisplayIcon", "")
+                                    ' The folder of the icon file, without its ",index" suffix.
+                                    Registry(1) = System.IO.Path.GetDirectoryName(CStr(ParentRegKey.GetValue("DisplayIcon", "")).Split(","c)(0))
                                 ElseIf shc.WorkingDirectory <> "" Then
                                     Registry(1) = shc.WorkingDirectory
                                 ElseIf shc.Path <> "" Then
@@ -204,8 +213,8 @@ Public Class GetUninstallerItems
                                 Try
                                     Dim ditT As New IO.DirectoryInfo(Registry(1))
                                     ' The folder creation date is used when the registry gives no
-                                    ' install date.
-                                    Registry(3) = ditT.CreationTime.Date 'folder create date
+                                    ' install date and the folder exists.
+                                    If ditT.Exists Then Registry(3) = ditT.CreationTime.Date 'folder create date
                                 Catch ex As Exception
                                 End Try
                             End If
@@ -331,6 +340,8 @@ Public Class GetUninstallerItems
                     End If
                 Catch ex As Exception
 
+                Finally
+                    If Not ParentRegKey Is Nothing Then ParentRegKey.Close()
                 End Try
             Next
 
@@ -355,9 +366,10 @@ Public Class GetUninstallerItems
             If Not RegistrySettings.StoredFlagOne Then
                 lvgs = GetInstalledPrograms()
                 For Each item As ListViewItem In ListViewName.Items
-                    ' The highlight is recomputed from the saved list. When StoredFlagOne is True,
-                    ' every highlight is cleared instead.
-                    SetItemForeColor(item, Not lvgs.Contains(item.Text.ToLower()))
+                    ' The highlight is recomputed from the saved list; as in ReadKey, an empty
+                    ' list marks nothing. When StoredFlagOne is True, every highlight is cleared
+                    ' instead.
+                    SetItemForeColor(item, lvgs.Count > 0 AndAlso Not lvgs.Contains(item.Text.ToLower()))
                 Next
             Else
                 For Each item As ListViewItem In ListViewName.Items
@@ -393,6 +405,7 @@ Public Class GetUninstallerItems
             For Each item As ListViewItem In ListViewName.Items
                 regKey.SetValue(item.Text, "")
             Next
+            regKey.Close()
         Catch ex As Exception
         End Try
     End Sub
@@ -404,6 +417,7 @@ Public Class GetUninstallerItems
             ' A name that is not present is ignored. If the key itself is missing, regKey is
             ' Nothing and the exception is swallowed.
             regKey.DeleteValue(UninstalledProgramName, False)
+            regKey.Close()
         Catch ex As Exception
         End Try
     End Sub
@@ -419,6 +433,7 @@ Public Class GetUninstallerItems
                     installedPrograms.Add(rkeyvalue.ToLower)
                 End If
             Next
+            regKey.Close()
 
         Catch ex As Exception
         End Try
@@ -457,29 +472,34 @@ Public Class GetUninstallerItems
         regkeys(2) = Registry.CurrentUser.OpenSubKey("SOFTWARE\Microsoft\Windows\CurrentVersion\Explorer\FileExts")
         regkeys(3) = Registry.LocalMachine.OpenSubKey("SOFTWARE\Microsoft\Windows\CurrentVersion\Explorer\ComDlg32\OpenSaveMRU")
         regkeys(4) = Registry.CurrentUser.OpenSubKey("SOFTWARE\Microsoft\Windows\CurrentVersion\Explorer\ComDlg32\OpenSaveMRU")
-        For c As Byte = 0 To 4
-            If Not regkeys(c) Is Nothing AndAlso regkeys(c).GetSubKeyNames.Length > 0 Then
-                For Each skName As String In regkeys(c).GetSubKeyNames
-                    Dim regkey As RegistryKey = regkeys(c).OpenSubKey(skName)
-                    Dim DisplayIcon As String = regkey.GetValue("DefaultIcon", "")
-                    If DisplayIcon <> "" Then
-                        If DisplayIcon.ToLower.Contains(displayname.ToLower) Then
-                            Return DisplayIcon
+        Try
+            For c As Byte = 0 To 4
+                If Not regkeys(c) Is Nothing AndAlso regkeys(c).GetSubKeyNames.Length > 0 Then
+                    For Each skName As String In regkeys(c).GetSubKeyNames
+                        Dim regkey As RegistryKey = regkeys(c).OpenSubKey(skName)
+                        Dim DisplayIcon As String = regkey.GetValue("DefaultIcon", "")
+                        regkey.Close()
+                        If DisplayIcon <> "" Then
+                            If DisplayIcon.ToLower.Contains(displayname.ToLower) Then
+                                Return DisplayIcon
+                            End If
                         End If
-                    End If
 
-                Next
-            End If
-        Next
+                    Next
+                End If
+            Next
+        Finally
+            For Each rootKey As RegistryKey In regkeys
+                If Not rootKey Is Nothing Then rootKey.Close()
+            Next
+        End Try
         Return ""
     End Function
 
     Private Sub GetLinkPaths()
         ShortcutPaths = New ArrayList
-        ' SpecialFolder.StartMenu is the current user's Start Menu, and the second root lies under
-        ' it, so paths can appear twice. That only repeats entries, since FindLnkPathFile returns
-        ' the first match.
-        Dim allUsersStartMenuPath As String = (System.Environment.GetFolderPath(Environment.SpecialFolder.StartMenu)).ToString
+        ' The all-users Start Menu first, then the current user's Programs folder.
+        Dim allUsersStartMenuPath As String = (System.Environment.GetFolderPath(Environment.SpecialFolder.CommonStartMenu)).ToString
         GetLinkPath(allUsersStartMenuPath, "*.lnk")
         Dim CurrentUserspath As String = Environment.ExpandEnvironmentVariables("%APPDATA%") & "\Microsoft\Windows\Start Menu\Programs"
         GetLinkPath(CurrentUserspath, "*.lnk")
@@ -519,11 +539,11 @@ Public Class GetUninstallerItems
 
                     If UninstallString.Contains("/") Then
                         RPos = InStr(UninstallString, "/")
-                        RParameter = UninstallString.Substring(1, RPos + 3)
+                        RParameter = UninstallString.Substring(0, RPos - 1)
 
                     ElseIf UninstallString.Contains("-") Then
                         RPos = InStr(UninstallString, "-")
-                        RParameter = UninstallString.Substring(0, RPos + 2)
+                        RParameter = UninstallString.Substring(0, RPos - 1)
 
                     ElseIf UninstallString.Contains("#") Then
                         RPos = InStr(UninstallString, "#")
@@ -538,7 +558,7 @@ Public Class GetUninstallerItems
                 End If
                 RParameter = IO.Path.GetDirectoryName(RParameter)
                 'If folder utst is not root
-                If InStr(RParameter, ":\") <> 3 AndAlso InStr(RParameter, ":/") <> 3 AndAlso InStr(RParameter, ".exe") = 2 Then
+                If InStr(RParameter, ":\") <> 3 AndAlso InStr(RParameter, ":/") <> 3 AndAlso InStr(RParameter, ":\") = 2 Then
                     Return RParameter
                 End If
 

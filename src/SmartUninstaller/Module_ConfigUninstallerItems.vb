@@ -17,12 +17,12 @@ Module Module_ConfigUninstallerItems
 
     Public Property LastViewDate As String
         Get
-            ' If the value is missing, the default is the date 30 days back, written as
-            ' year-month-day without leading zeros, so month 3 day 5 becomes "-3-5".
-            Return REG_SZ_GetValue(Registry.CurrentUser, configKeyName, "LastViewDate", Date.Today.AddDays(-30).ToString("yyyy-M-d"))
+            ' If the value is missing, the default is the date 30 days back, written as yyyyMMdd,
+            ' the form the scan parses.
+            Return REG_SZ_GetValue(Registry.CurrentUser, configKeyName, "LastViewDate", Date.Today.AddDays(-30).ToString("yyyyMMdd"))
         End Get
         Set(ByVal value As String)
-            REG_SZ_SetValue(Registry.CurrentUser, configKeyName, "LastViewDate", Date.Today.ToString("yyyy-M-d"), False)
+            REG_SZ_SetValue(Registry.CurrentUser, configKeyName, "LastViewDate", value, False)
         End Set
     End Property
 
@@ -152,6 +152,7 @@ Module Module_ConfigUninstallerItems
         Try
             Dim iniKey As RegistryKey = MainKey.OpenSubKey(SubKey)
             If iniKey IsNot Nothing Then
+                iniKey.Close()
                 Return True
             End If
         Catch ex As Exception

@@ -59,12 +59,14 @@ Public Class Module_GetUninstallerItems
                                 imageListName32 As ImageList)
 
         GetStartMenuShortcut()
+        totalSize = 0
         Dim regkey As RegistryKey = Nothing
 
         Try
             regkey = Registry.LocalMachine.OpenSubKey(key_Normal)
             If Not regkey Is Nothing Then
                 GetUninstallItem(regkey, listViewName, imageListName, imageListName32, isX64OS)
+                regkey.Close()
             End If
         Catch ex As Exception
 
@@ -74,6 +76,7 @@ Public Class Module_GetUninstallerItems
             regkey = Registry.CurrentUser.OpenSubKey(key_Normal)
             If Not regkey Is Nothing Then
                 GetUninstallItem(regkey, listViewName, imageListName, imageListName32, isX64OS)
+                regkey.Close()
             End If
         Catch ex As Exception
 
@@ -86,6 +89,7 @@ Public Class Module_GetUninstallerItems
                 regkey = Registry.LocalMachine.OpenSubKey(key_Wow32)
                 If Not regkey Is Nothing Then
                     GetUninstallItem(regkey, listViewName, imageListName, imageListName32, Not isX64OS)
+                    regkey.Close()
                 End If
             Catch ex As Exception
 
@@ -108,7 +112,6 @@ Public Class Module_GetUninstallerItems
                                  IsX64Program As Boolean)
 
         Try
-            totalSize = 0
             ' Localises the template once per key scanned. The day count is placed into {0}.
             MultiLanguage.StringUpdateLangText(strDaysAgoTemplate, 3135)
 
@@ -124,9 +127,10 @@ Public Class Module_GetUninstallerItems
                 ' depends on location staying at index 1.
                 Dim UninstallerItemInsertToListView(14) As String
                 Dim itemGroupName As String = ""
+                Dim regSubKey As RegistryKey = Nothing
 
                 Try
-                    Dim regSubKey As RegistryKey = RegistryKey.OpenSubKey(subKeyStr)
+                    regSubKey = RegistryKey.OpenSubKey(subKeyStr)
                     ' Subkeys with no values at all are skipped.
                     If regSubKey.GetValueNames().Length > 0 Then
 
@@ -186,7 +190,7 @@ Public Class Module_GetUninstallerItems
 
                                     ' 1. Using DisplayIcon (Uninstall.exe) to Replace InstallLocation Directory
                                     If regSubKey.GetValue("DisplayIcon", "") <> "" Then
-                                        UninstallerItemInsertToListView(1) = regSubKey.GetValue("DisplayIcon", "")
+                                        UninstallerItemInsertToListView(1) = Path.GetDirectoryName(CStr(regSubKey.GetValue("DisplayIcon", "")).Split(","c)(0))
                                         ' 2. Using Shortcut.WorkingDirectory to Replace InstallLocation Directory
                                     ElseIf Not shortcut Is Nothing AndAlso shortcut.WorkingDirectory <> "" Then
                                         UninstallerItemInsertToListView(1) = shortcut.WorkingDirectory
@@ -195,8 +199,8 @@ Public Class Module_GetUninstallerItems
                                         UninstallerItemInsertToListView(1) = Path.GetDirectoryName(shortcut.Path)
                                         ' 3. Get Path From Uninstall Command
                                     ElseIf Not MyClsRegex.IsGUID(subKeyStr) AndAlso
-                                        GetAppDirectory(UninstallerItemInsertToListView(10)) <> "" Then
-                                        UninstallerItemInsertToListView(1) = GetAppDirectory(UninstallerItemInsertToListView(3))
+                                        GetAppDirectory(regSubKey.GetValue("UninstallString", "")) <> "" Then
+                                        UninstallerItemInsertToListView(1) = GetAppDirectory(regSubKey.GetValue("UninstallString", ""))
                                     End If
                                 End If
                             Catch ex As Exception
@@ -241,7 +245,7 @@ Public Class Module_GetUninstallerItems
                             If UninstallerItemInsertToListView(3) <> "" Then
 
                                 Try
-                                    dtInstallDate = Date.ParseExact(UninstallerItemInsertToListView(3), "yyyyddMM", System.Globalization.CultureInfo.InstalledUICulture)
+                                    dtInstallDate = Date.ParseExact(UninstallerItemInsertToListView(3), "yyyyMMdd", System.Globalization.CultureInfo.InstalledUICulture)
                                 Catch ex As Exception
                                 End Try
 
@@ -257,7 +261,7 @@ Public Class Module_GetUninstallerItems
                                     ' InstallDate string. If the string exists but fails to parse,
                                     ' the column keeps the raw text.
                                     Dim dirInfo As System.IO.DirectoryInfo = New System.IO.DirectoryInfo(UninstallerItemInsertToListView(1))
-                                    dtInstallDate = dirInfo.CreationTime.Date
+                                    If dirInfo.Exists Then dtInstallDate = dirInfo.CreationTime.Date
                                 Catch ex As Exception
 
                                 End Try
@@ -433,6 +437,8 @@ Public Class Module_GetUninstallerItems
                     End If
 
                 Catch ex As Exception
+                Finally
+                    If regSubKey IsNot Nothing Then regSubKey.Close()
                 End Try
 NextSubKey:
                 upc += 1
@@ -535,7 +541,9 @@ NextSubKey:
                         ' Returns the first CLSID default value that contains the id,
                         ' case-insensitive. A subkey that cannot be opened throws, which ends the
                         ' whole search with "".
-                        Dim strClsidValue As String = clsidRootDir(clsidRootDir_ID).OpenSubKey(clsidDir).GetValue("", "")
+                        Dim clsidKey As RegistryKey = clsidRootDir(clsidRootDir_ID).OpenSubKey(clsidDir)
+                        Dim strClsidValue As String = clsidKey.GetValue("", "")
+                        clsidKey.Close()
                         If strClsidValue <> "" AndAlso
                             strClsidValue.ToLower.Contains(classID.ToLower) Then
                             Return strClsidValue
@@ -544,6 +552,10 @@ NextSubKey:
                 End If
             Next
         Catch ex As Exception
+        Finally
+            For Each rootKey As RegistryKey In clsidRootDir
+                If rootKey IsNot Nothing Then rootKey.Close()
+            Next
         End Try
         Return ""
     End Function
@@ -624,15 +636,15 @@ NextSubKey:
                         Dim tmpNum As Byte
                         If strUninstaller.Contains(".exe") Then
                             tmpNum = InStr(strUninstaller, ".exe")
-                            tmpUninstaller = strUninstaller.Substring(1, tmpNum + 3)
+                            tmpUninstaller = strUninstaller.Substring(0, tmpNum + 3)
                         ElseIf strUninstaller.Contains(".dll") Then
                             tmpNum = InStr(strUninstaller, ".dll")
                             tmpUninstaller = strUninstaller.Substring(0, tmpNum + 2)
                         ElseIf strUninstaller.Contains(".bat") Then
                             tmpNum = InStr(strUninstaller, ".bat")
                             tmpUninstaller = strUninstaller.Substring(tmpNum + 3, strUninstaller.Length - tmpNum - 3)
-                            If tmpUninstaller.Contains("C:\") Then
-                                tmpNum = InStr(tmpUninstaller, "C:\")
+                            If tmpUninstaller.Contains(":\") Then
+                                tmpNum = InStr(tmpUninstaller, ":\")
                                 tmpUninstaller = tmpUninstaller.Substring(tmpNum - 2)
                             End If
                         Else
@@ -643,7 +655,7 @@ NextSubKey:
                     tmpUninstaller = Path.GetDirectoryName(tmpUninstaller)
                     If InStr(tmpUninstaller, "%") <> 3 AndAlso
                             InStr(tmpUninstaller, """") <> 3 AndAlso
-                            InStr(tmpUninstaller, "C:\") = 2 Then
+                            InStr(tmpUninstaller, ":\") = 2 Then
                         Return tmpUninstaller
                     End If
 

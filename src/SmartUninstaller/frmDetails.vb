@@ -24,11 +24,11 @@ Public Class frmDetails
             ' Relies on the combo and lvwPrograms keeping the same order.
             Dim tItem As ListViewItem = objFrmMain.lvwPrograms.Items(ProgramsComboBox.SelectedIndex)
             ProgramIconLabel.ImageIndex = tItem.ImageIndex
-            ' Fixed column positions in lvwPrograms: 6 is comments, 9 is publisher, 8 is disk
-            ' size.
-            HelpLink.Text = tItem.SubItems(6).Text 'get Comments info
-            AboutLink.Text = tItem.SubItems(9).Text 'get publisher
-            UpdateLink.Text = tItem.SubItems(8).Text 'get Size disk used
+            ' Fixed column positions in lvwPrograms: 9 is comments, 5 is the publisher's about
+            ' URL, 2 is disk size.
+            HelpLink.Text = tItem.SubItems(9).Text 'get Comments info
+            AboutLink.Text = tItem.SubItems(5).Text 'get publisher's page
+            UpdateLink.Text = tItem.SubItems(2).Text 'get Size disk used
             'bersihkan elemen didalam ProgramDetailsList
             ProgramDetailsList.Items.Clear()
             'aktifkan prosedur GetMoreProgramInfo() utk menampilkan infromasi program pada ProgramDetailsList

@@ -41,7 +41,9 @@ Namespace App.Settings
             Get
                 Dim sValue As String = ""
                 Try
-                    sValue = CStr(Microsoft.Win32.Registry.CurrentUser.OpenSubKey(CLASS_Path).GetValue(StringLookup.GetString(12145), ""))
+                    Using key As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey(CLASS_Path)
+                        sValue = CStr(key.GetValue(StringLookup.GetString(12145), ""))
+                    End Using
                 Catch ex As Exception
                 End Try
 
@@ -58,7 +60,9 @@ Namespace App.Settings
                 Try
                     ' CreateSubKey creates the key if it is absent. The View is stored by its
                     ' name, e.g. "Details", and write failures are ignored.
-                    Microsoft.Win32.Registry.CurrentUser.CreateSubKey(CLASS_Path).SetValue(StringLookup.GetString(12145), value.ToString())
+                    Using key As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.CreateSubKey(CLASS_Path)
+                        key.SetValue(StringLookup.GetString(12145), value.ToString())
+                    End Using
                 Catch ex As Exception
 
                 End Try
@@ -140,11 +144,13 @@ Namespace App.Settings
                     subKey = regStr.Replace(StringLookup.GetString(12308), "")
                 End If
 
-                If hkey.OpenSubKey(subKey) Is Nothing Then
-                    Return False
-                Else
-                    Return True
-                End If
+                Using key As Microsoft.Win32.RegistryKey = hkey.OpenSubKey(subKey)
+                    If key Is Nothing Then
+                        Return False
+                    Else
+                        Return True
+                    End If
+                End Using
             End Get
         End Property
         ''' <summary>
@@ -201,6 +207,7 @@ Namespace App.Settings
                 If neWdata <> "" Then
                     msubKey.SetValue(StringLookup.GetString(12345), neWdata)
                 End If
+                msubKey?.Close()
                 Return True
             Catch
                 Return False
@@ -250,9 +257,11 @@ Namespace App.Settings
                 End Select
 
                 ' A key that does not exist counts as already deleted.
-                If RegKey.OpenSubKey(key) Is Nothing Then
-                    Return True
-                End If
+                Using existingKey As Microsoft.Win32.RegistryKey = RegKey.OpenSubKey(key)
+                    If existingKey Is Nothing Then
+                        Return True
+                    End If
+                End Using
 
                 ' The tree is tried first; deleting the key alone works only when it has no
                 ' subkeys.
