@@ -557,8 +557,8 @@ Public Class GetUninstallerItems
                     End If
                 End If
                 RParameter = IO.Path.GetDirectoryName(RParameter)
-                'If folder utst is not root
-                If InStr(RParameter, ":\") <> 3 AndAlso InStr(RParameter, ":/") <> 3 AndAlso InStr(RParameter, ":\") = 2 Then
+                'Only a folder on a drive, such as "c:\app", is returned
+                If InStr(RParameter, ":\") = 2 Then
                     Return RParameter
                 End If
 
