@@ -62,24 +62,24 @@ Public Class OptionTests
                     options.ShowHotFixCheckBox.Checked = False
                     options.CancelChangesButton.PerformClick()
                 End Sub)
-            Assert.True(RegistrySettings.StoredFlagTwo)
+            Assert.True(RegistrySettings.ShowHotFix)
             Assert.Contains("Tool Update", Names(main))
         End Using
     End Sub
 
     <Fact>
     Public Sub StoredValuesReadBackOrGiveTheirDefaults()
-        Assert.Equal(0, RegistrySettings.StoredIntValue)
-        Assert.Equal(SortOrder.None, RegistrySettings.StoredSortOrder)
-        Assert.Equal(Application.StartupPath, RegistrySettings.StoredFolderPath)
+        Assert.Equal(0, RegistrySettings.SortColumnID)
+        Assert.Equal(SortOrder.None, RegistrySettings.LastSortOrder)
+        Assert.Equal(Application.StartupPath, RegistrySettings.BackupRegistryDirectory)
         Assert.Equal(View.LargeIcon, RegistrySettings.ListViewMode)
-        RegistrySettings.StoredIntValue = 7
-        RegistrySettings.StoredSortOrder = SortOrder.Descending
-        RegistrySettings.StoredFolderPath = TempFolder
+        RegistrySettings.SortColumnID = 7
+        RegistrySettings.LastSortOrder = SortOrder.Descending
+        RegistrySettings.BackupRegistryDirectory = TempFolder
         RegistrySettings.ListViewMode = View.Details
-        Assert.Equal(7, RegistrySettings.StoredIntValue)
-        Assert.Equal(SortOrder.Descending, RegistrySettings.StoredSortOrder)
-        Assert.Equal(TempFolder, RegistrySettings.StoredFolderPath)
+        Assert.Equal(7, RegistrySettings.SortColumnID)
+        Assert.Equal(SortOrder.Descending, RegistrySettings.LastSortOrder)
+        Assert.Equal(TempFolder, RegistrySettings.BackupRegistryDirectory)
         ' The stored view name matches none of the hidden names.
         Assert.Equal(View.LargeIcon, RegistrySettings.ListViewMode)
     End Sub

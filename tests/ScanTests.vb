@@ -68,12 +68,12 @@ Public Class ScanTests
         WriteEntry("MicrosoftHotfix", "DisplayName", "Hotfix KB100", "URLInfoAbout", "https://support.microsoft.com/kb100", "UninstallString", "/bin/true")
         Using main = ShowMain()
             Assert.Empty(Names(main))
-            RegistrySettings.StoredFlagTwo = True
+            RegistrySettings.ShowHotFix = True
             main.GetItems()
             Assert.Equal({"Hotfix KB100", "Security Update for Tool"}, Names(main).OrderBy(Function(n) n))
             Assert.Equal("lvgHotFix", Row(main, "Hotfix KB100").Group.Name)
-            RegistrySettings.StoredFlagTwo = False
-            RegistrySettings.StoredFlagThree = True
+            RegistrySettings.ShowHotFix = False
+            RegistrySettings.ShowMicrosoft = True
             main.GetItems()
             Assert.Equal({"Runtime"}, Names(main))
             Assert.Equal("lvgMicrosoft", Row(main, "Runtime").Group.Name)

@@ -36,9 +36,9 @@ Public Class GetUninstallerItems
         ' ShortcutPaths must be filled before any ReadKey call, because FindLnkPathFile searches
         ' it for every entry.
         GetLinkPaths()
-        ' The saved list is loaded only when StoredFlagOne is False. When it is True, lvgs may
+        ' The saved list is loaded only when NotMarkedRed is False. When it is True, lvgs may
         ' stay Nothing, and the AndAlso at the highlight step keeps it from being read.
-        If Not RegistrySettings.StoredFlagOne Then
+        If Not RegistrySettings.NotMarkedRed Then
             lvgs = GetInstalledPrograms()
         End If
 
@@ -132,8 +132,8 @@ Public Class GetUninstallerItems
                         ' "update" is treated as a hotfix.
                         IsHotFix = Registry(0).ToLower.Contains("hotfix") OrElse Registry(0).ToLower.Contains("kb") OrElse Registry(0).ToLower.Contains("update")
                         If IsHotFix Then
-                            ' When StoredFlagTwo is False, hotfix entries are not listed at all.
-                            If Not RegistrySettings.StoredFlagTwo Then
+                            ' When ShowHotFix is False, hotfix entries are not listed at all.
+                            If Not RegistrySettings.ShowHotFix Then
                                 Continue For
                             Else
                                 GroupNameStr = ProgramGroup.lvgHotFix.ToString
@@ -228,10 +228,10 @@ Public Class GetUninstallerItems
                         IsMicrosoft = (Registry(5) <> "" AndAlso Registry(5).ToLower.Contains("microsoft.com")) _
                             OrElse (Registry(0) <> "" AndAlso Registry(0).ToLower.Contains("microsoft.com"))
                         If IsMicrosoft Then
-                            ' When StoredFlagThree is False, Microsoft entries are dropped, unless
+                            ' When ShowMicrosoft is False, Microsoft entries are dropped, unless
                             ' they are hotfixes. A hotfix keeps its hotfix group, because
                             ' GroupNameStr is only set here when still empty.
-                            If Not RegistrySettings.StoredFlagThree AndAlso Not IsHotFix Then
+                            If Not RegistrySettings.ShowMicrosoft AndAlso Not IsHotFix Then
                                 Continue For
                             End If
                             If GroupNameStr = "" Then GroupNameStr = ProgramGroup.lvgMicrosoft.ToString
@@ -326,7 +326,7 @@ Public Class GetUninstallerItems
                         ' saved list exists and is not empty. On a first run nothing is marked.
                         ' The check is on the lowercased name, which is the same form
                         ' GetInstalledPrograms stores.
-                        If Not RegistrySettings.StoredFlagOne AndAlso lvgs.Count > 0 Then
+                        If Not RegistrySettings.NotMarkedRed AndAlso lvgs.Count > 0 Then
                             If Not lvgs.Contains(Registry(0).ToLower) Then
                                 SetItemForeColor(listviewitemData, True)
                             End If
@@ -363,11 +363,11 @@ Public Class GetUninstallerItems
 
    Public Sub SetItemColorForAllProgram(ByVal ListViewName As ListView)
         Try
-            If Not RegistrySettings.StoredFlagOne Then
+            If Not RegistrySettings.NotMarkedRed Then
                 lvgs = GetInstalledPrograms()
                 For Each item As ListViewItem In ListViewName.Items
                     ' The highlight is recomputed from the saved list; as in ReadKey, an empty
-                    ' list marks nothing. When StoredFlagOne is True, every highlight is cleared
+                    ' list marks nothing. When NotMarkedRed is True, every highlight is cleared
                     ' instead.
                     SetItemForeColor(item, lvgs.Count > 0 AndAlso Not lvgs.Contains(item.Text.ToLower()))
                 Next

@@ -6,19 +6,17 @@ Public Class frmOption
     Public Shared objFrmMain As frmMain
 
     Private Sub frmOption_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        ' StoredFlagOne holds the not-red choice, Two the hotfix choice, Three the Microsoft
-        ' choice; OkButton_Click must save them to the same flags.
-        Me.NotMarkedRedCheckBox.Checked = RegistrySettings.StoredFlagOne
-        Me.ShowHotFixCheckBox.Checked = RegistrySettings.StoredFlagTwo
-        Me.ShowMicrosoftCheckBox.Checked = RegistrySettings.StoredFlagThree
+        Me.NotMarkedRedCheckBox.Checked = RegistrySettings.NotMarkedRed
+        Me.ShowHotFixCheckBox.Checked = RegistrySettings.ShowHotFix
+        Me.ShowMicrosoftCheckBox.Checked = RegistrySettings.ShowMicrosoft
 
     End Sub
 
     Private Sub OkButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OkButton.Click
         Me.Hide()
-        RegistrySettings.StoredFlagOne = Me.NotMarkedRedCheckBox.Checked
-        RegistrySettings.StoredFlagThree = Me.ShowMicrosoftCheckBox.Checked
-        RegistrySettings.StoredFlagTwo = Me.ShowHotFixCheckBox.Checked
+        RegistrySettings.NotMarkedRed = Me.NotMarkedRedCheckBox.Checked
+        RegistrySettings.ShowMicrosoft = Me.ShowMicrosoftCheckBox.Checked
+        RegistrySettings.ShowHotFix = Me.ShowHotFixCheckBox.Checked
         ' objFrmMain is shared and must be assigned before OK is clicked, or this throws.
         objFrmMain.GetItems()
         objFrmMain.objUninstaller.SetItemColorForAllProgram(objFrmMain.lvwPrograms)

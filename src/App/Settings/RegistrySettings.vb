@@ -8,29 +8,29 @@ Namespace App.Settings
         ''' The product name must contain a '-'. Only the parts before the first and second '-' go
         ''' into the path, and without a '-' the index 1 throws when the module is first used.
         ''' </summary>
-        Private CLASS_Path As String = StringLookup.GetString(12368) & Trim(My.Application.Info.CompanyName) & StringLookup.GetString(3238) & Trim(My.Application.Info.ProductName.ToString.Split("-"c)(0)) & StringLookup.GetString(3238) & Trim(My.Application.Info.ProductName.ToString.Split("-"c)(1))
-        Property StoredFlagOne() As Boolean
+        Private ConfigKeyName As String = StringLookup.GetString(12368) & Trim(My.Application.Info.CompanyName) & StringLookup.GetString(3238) & Trim(My.Application.Info.ProductName.ToString.Split("-"c)(0)) & StringLookup.GetString(3238) & Trim(My.Application.Info.ProductName.ToString.Split("-"c)(1))
+        Property NotMarkedRed() As Boolean
             Get
-                Return W7MPCL.MyClsBlnREG_DWORD.RegIsSeted(Microsoft.Win32.Registry.CurrentUser, CLASS_Path, StringLookup.GetString(12072))
+                Return W7MPCL.MyClsBlnREG_DWORD.RegIsSeted(Microsoft.Win32.Registry.CurrentUser, ConfigKeyName, StringLookup.GetString(12072))
             End Get
             Set(ByVal nValue As Boolean)
-                W7MPCL.MyClsBlnREG_DWORD.SetRegValue(Microsoft.Win32.Registry.CurrentUser, CLASS_Path, StringLookup.GetString(12072), nValue)
+                W7MPCL.MyClsBlnREG_DWORD.SetRegValue(Microsoft.Win32.Registry.CurrentUser, ConfigKeyName, StringLookup.GetString(12072), nValue)
             End Set
         End Property
-        Property StoredFlagTwo() As Boolean
+        Property ShowHotFix() As Boolean
             Get
-                Return W7MPCL.MyClsBlnREG_DWORD.RegIsSeted(Microsoft.Win32.Registry.CurrentUser, CLASS_Path, StringLookup.GetString(12097))
+                Return W7MPCL.MyClsBlnREG_DWORD.RegIsSeted(Microsoft.Win32.Registry.CurrentUser, ConfigKeyName, StringLookup.GetString(12097))
             End Get
             Set(ByVal nValue As Boolean)
-                W7MPCL.MyClsBlnREG_DWORD.SetRegValue(Microsoft.Win32.Registry.CurrentUser, CLASS_Path, StringLookup.GetString(12097), nValue)
+                W7MPCL.MyClsBlnREG_DWORD.SetRegValue(Microsoft.Win32.Registry.CurrentUser, ConfigKeyName, StringLookup.GetString(12097), nValue)
             End Set
         End Property
-        Property StoredFlagThree() As Boolean
+        Property ShowMicrosoft() As Boolean
             Get
-                Return W7MPCL.MyClsBlnREG_DWORD.RegIsSeted(Microsoft.Win32.Registry.CurrentUser, CLASS_Path, StringLookup.GetString(12118))
+                Return W7MPCL.MyClsBlnREG_DWORD.RegIsSeted(Microsoft.Win32.Registry.CurrentUser, ConfigKeyName, StringLookup.GetString(12118))
             End Get
             Set(ByVal nValue As Boolean)
-                W7MPCL.MyClsBlnREG_DWORD.SetRegValue(Microsoft.Win32.Registry.CurrentUser, CLASS_Path, StringLookup.GetString(12118), nValue)
+                W7MPCL.MyClsBlnREG_DWORD.SetRegValue(Microsoft.Win32.Registry.CurrentUser, ConfigKeyName, StringLookup.GetString(12118), nValue)
             End Set
         End Property
         ''' <summary>
@@ -41,7 +41,7 @@ Namespace App.Settings
             Get
                 Dim sValue As String = ""
                 Try
-                    Using key As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey(CLASS_Path)
+                    Using key As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey(ConfigKeyName)
                         sValue = CStr(key.GetValue(StringLookup.GetString(12145), ""))
                     End Using
                 Catch ex As Exception
@@ -60,7 +60,7 @@ Namespace App.Settings
                 Try
                     ' CreateSubKey creates the key if it is absent. The View is stored by its
                     ' name, e.g. "Details", and write failures are ignored.
-                    Using key As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.CreateSubKey(CLASS_Path)
+                    Using key As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.CreateSubKey(ConfigKeyName)
                         key.SetValue(StringLookup.GetString(12145), value.ToString())
                     End Using
                 Catch ex As Exception
@@ -68,31 +68,31 @@ Namespace App.Settings
                 End Try
             End Set
         End Property
-        Property StoredIntValue() As Integer
+        Property SortColumnID() As Integer
             Get
-                Return W7MPCL.MyClsREG_DWORD.GetRegValue(Microsoft.Win32.Registry.CurrentUser, CLASS_Path, StringLookup.GetString(12170), 0)
+                Return W7MPCL.MyClsREG_DWORD.GetRegValue(Microsoft.Win32.Registry.CurrentUser, ConfigKeyName, StringLookup.GetString(12170), 0)
             End Get
             Set(ByVal value As Integer)
-                W7MPCL.MyClsREG_DWORD.SetRegValue(Microsoft.Win32.Registry.CurrentUser, CLASS_Path, StringLookup.GetString(12170), value, -2)
+                W7MPCL.MyClsREG_DWORD.SetRegValue(Microsoft.Win32.Registry.CurrentUser, ConfigKeyName, StringLookup.GetString(12170), value, -2)
             End Set
         End Property
-        Property StoredSortOrder() As SortOrder
+        Property LastSortOrder() As SortOrder
             Get
                 ' The integer is cast back to SortOrder, so a stored 0 becomes SortOrder.None.
-                Return CType(W7MPCL.MyClsREG_DWORD.GetRegValue(Microsoft.Win32.Registry.CurrentUser, CLASS_Path, StringLookup.GetString(12195), 0), SortOrder)
+                Return CType(W7MPCL.MyClsREG_DWORD.GetRegValue(Microsoft.Win32.Registry.CurrentUser, ConfigKeyName, StringLookup.GetString(12195), 0), SortOrder)
             End Get
             Set(ByVal value As SortOrder)
-                W7MPCL.MyClsREG_DWORD.SetRegValue(Microsoft.Win32.Registry.CurrentUser, CLASS_Path, StringLookup.GetString(12195), value, -2)
+                W7MPCL.MyClsREG_DWORD.SetRegValue(Microsoft.Win32.Registry.CurrentUser, ConfigKeyName, StringLookup.GetString(12195), value, -2)
             End Set
         End Property
 
-        Property StoredFolderPath() As String
+        Property BackupRegistryDirectory() As String
             Get
-                Dim sValue As String = W7MPCL.MyClsREG_SZ.GetRegValue(Microsoft.Win32.Registry.CurrentUser, CLASS_Path, StringLookup.GetString(12222), Application.StartupPath)
+                Dim sValue As String = W7MPCL.MyClsREG_SZ.GetRegValue(Microsoft.Win32.Registry.CurrentUser, ConfigKeyName, StringLookup.GetString(12222), Application.StartupPath)
                 Return sValue
             End Get
             Set(ByVal value As String)
-                W7MPCL.MyClsREG_SZ.SetRegValue(Microsoft.Win32.Registry.CurrentUser, CLASS_Path, StringLookup.GetString(12222), value)
+                W7MPCL.MyClsREG_SZ.SetRegValue(Microsoft.Win32.Registry.CurrentUser, ConfigKeyName, StringLookup.GetString(12222), value)
             End Set
         End Property
 
