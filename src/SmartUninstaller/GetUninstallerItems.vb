@@ -5,7 +5,7 @@ Imports App.Settings
 Namespace SmartUninstaller
 Public Class GetUninstallerItems
 
-    Private lvgs, ShortcutPaths As ArrayList
+    Private savedPrograms, ShortcutPaths As ArrayList
 
     Private Const UninstallRegKey As String = "SOFTWARE\Microsoft\Windows\CurrentVersion\Uninstall"
     Private Const UninstallRegKey64 As String = "SOFTWARE\Wow6432Node\Microsoft\Windows\CurrentVersion\Uninstall"
@@ -36,10 +36,11 @@ Public Class GetUninstallerItems
         ' ShortcutPaths must be filled before any ReadKey call, because FindLnkPathFile searches
         ' it for every entry.
         GetLinkPaths()
-        ' The saved list is loaded only when NotMarkedRed is False. When it is True, lvgs may
-        ' stay Nothing, and the AndAlso at the highlight step keeps it from being read.
+        ' The saved list is loaded only when NotMarkedRed is False. When it is True,
+        ' savedPrograms may stay Nothing, and the AndAlso at the highlight step keeps it from
+        ' being read.
         If Not RegistrySettings.NotMarkedRed Then
-            lvgs = GetInstalledPrograms()
+            savedPrograms = GetInstalledPrograms()
         End If
 
         Dim regkey As RegistryKey = Nothing
@@ -88,11 +89,11 @@ Public Class GetUninstallerItems
                       ByVal imageListName As ImageList, ByVal imageListName32 As ImageList, ByVal CurrentStateIs64 As Boolean)
 
         Dim listviewitemData As ListViewItem
-        Dim Registry As String() 'that save each rows for addig to the ListView 
+        Dim columns As String() 'that save each rows for addig to the ListView 
         Dim ResolvedPicPath As String = "" 'that save path file icons
         Dim BigDefaultIcon, DefaultIcon As System.Drawing.Icon
         Dim GroupNameStr As String
-        Dim ParentRegKey As RegistryKey = Nothing
+        Dim regSubKey As RegistryKey = Nothing
         Dim EstimatedSize As Long
         Dim IsHotFix, IsMicrosoft As Boolean
 
@@ -107,30 +108,30 @@ Public Class GetUninstallerItems
                 ' previous entry. Every slot becomes a ListView column: 0 name, 1 location, 2
                 ' size, 3 date, 4 publisher, 10 uninstall command, 12 parent key, 13 subkey name,
                 ' 14 bitness.
-                ReDim Registry(0 To 14)
+                ReDim columns(0 To 14)
                 GroupNameStr = ""
 
                 ' Each subkey has its own Try, so one unreadable entry is skipped without ending
                 ' the loop.
                 Try
                     'Open Regkey And Get key value from Registry 
-                    ParentRegKey = regKey.OpenSubKey(rkeyName)
+                    regSubKey = regKey.OpenSubKey(rkeyName)
                     ' Subkeys without any values are skipped.
-                    If ParentRegKey.GetValueNames.Length > 0 Then
-                        Registry(0) = ParentRegKey.GetValue("DisplayName", "")
+                    If regSubKey.GetValueNames.Length > 0 Then
+                        columns(0) = regSubKey.GetValue("DisplayName", "")
 
                         ' When there is no DisplayName, the subkey name is shown instead.
-                        If Registry(0) = "" Then
-                            Registry(0) = rkeyName
+                        If columns(0) = "" Then
+                            columns(0) = rkeyName
                         End If
 
                         ' Entries whose only name is a GUID are not listed.
-                        If W7MPCL.MatchExtractGUID.MatchGUID(Registry(0)) Then
+                        If W7MPCL.MatchExtractGUID.MatchGUID(columns(0)) Then
                             Continue For
                         End If
                         ' The match is case-insensitive, so any name containing "hotfix", "kb" or
                         ' "update" is treated as a hotfix.
-                        IsHotFix = Registry(0).ToLower.Contains("hotfix") OrElse Registry(0).ToLower.Contains("kb") OrElse Registry(0).ToLower.Contains("update")
+                        IsHotFix = columns(0).ToLower.Contains("hotfix") OrElse columns(0).ToLower.Contains("kb") OrElse columns(0).ToLower.Contains("update")
                         If IsHotFix Then
                             ' When ShowHotFix is False, hotfix entries are not listed at all.
                             If Not RegistrySettings.ShowHotFix Then
@@ -140,14 +141,14 @@ Public Class GetUninstallerItems
                             End If
                         End If
 
-                        Registry(10) = ParentRegKey.GetValue("UninstallString", "")
+                        columns(10) = regSubKey.GetValue("UninstallString", "")
 
                         ' An entry with no uninstall command is dropped, unless its key name is a
                         ' GUID. A GUID key gets an msiexec command built from it, e.g.
                         ' "msiexec.exe /I{guid}".
-                        If Registry(10) = "" Then
+                        If columns(10) = "" Then
                             If W7MPCL.MatchExtractGUID.MatchGUID(rkeyName) Then
-                                Registry(10) = "msiexec.exe /I" & rkeyName
+                                columns(10) = "msiexec.exe /I" & rkeyName
                             Else
                                 Continue For
                             End If
@@ -157,31 +158,31 @@ Public Class GetUninstallerItems
                         Dim shc As W7MPCL.Shortcut.ShortcutArguments = Nothing
                         Try
 
-                            Registry(1) = ParentRegKey.GetValue("InstallLocation", "")
+                            columns(1) = regSubKey.GetValue("InstallLocation", "")
                             ' A location containing "users" is cleared. The path then comes from
                             ' DisplayIcon, the shortcut, or the uninstall command instead.
-                            If Registry(1) <> "" AndAlso CStr(Registry(1)).ToLower.Contains("users") Then
-                                Registry(1) = ""
+                            If columns(1) <> "" AndAlso CStr(columns(1)).ToLower.Contains("users") Then
+                                columns(1) = ""
                             End If
-                            Dim LnkFile As String = FindLnkPathFile(Registry(0))
+                            Dim LnkFile As String = FindLnkPathFile(columns(0))
                             'Get DateFolder From lnk file for finding install date
                             If LnkFile <> "" Then
                                 shc = W7MPCL.Shortcut.GetShortcutArgs(LnkFile)
                             End If
 
-                            If Registry(1) = "" Then
+                            If columns(1) = "" Then
 
-                                If ParentRegKey.GetValue("DisplayIcon", "") <> "" Then
+                                If regSubKey.GetValue("DisplayIcon", "") <> "" Then
                                     ' The folder of the icon file, without its ",index" suffix.
-                                    Registry(1) = System.IO.Path.GetDirectoryName(CStr(ParentRegKey.GetValue("DisplayIcon", "")).Split(","c)(0))
+                                    columns(1) = System.IO.Path.GetDirectoryName(CStr(regSubKey.GetValue("DisplayIcon", "")).Split(","c)(0))
                                 ElseIf shc.WorkingDirectory <> "" Then
-                                    Registry(1) = shc.WorkingDirectory
+                                    columns(1) = shc.WorkingDirectory
                                 ElseIf shc.Path <> "" Then
-                                    Registry(1) = System.IO.Path.GetDirectoryName(shc.Path)
+                                    columns(1) = System.IO.Path.GetDirectoryName(shc.Path)
                                 Else
                                     If Not W7MPCL.MatchExtractGUID.MatchGUID(rkeyName) Then
-                                        If CheckAppPathIfExist(Registry(10)) <> "" Then
-                                            Registry(1) = CheckAppPathIfExist(Registry(10))
+                                        If CheckAppPathIfExist(columns(10)) <> "" Then
+                                            columns(1) = CheckAppPathIfExist(columns(10))
                                         End If
                                     End If
                                 End If
@@ -190,31 +191,31 @@ Public Class GetUninstallerItems
                         End Try
 
                         'if program already exist in other location
-                        If LVSearchProgramName(listViewName, Registry(0), Registry(1)) Then Continue For
+                        If LVSearchProgramName(listViewName, columns(0), columns(1)) Then Continue For
                         ' A missing EstimatedSize becomes 0 before it is formatted.
                         EstimatedSize = 0
-                        EstimatedSize = ParentRegKey.GetValue("EstimatedSize", 0)
-                        Registry(2) = W7MPCL.FormatUnit.GetFormatedKB(EstimatedSize)
+                        EstimatedSize = regSubKey.GetValue("EstimatedSize", 0)
+                        columns(2) = W7MPCL.FormatUnit.GetFormatedKB(EstimatedSize)
 
-                        Registry(3) = ParentRegKey.GetValue("InstallDate", "")
+                        columns(3) = regSubKey.GetValue("InstallDate", "")
 
-                        If Registry(3) <> "" Then
+                        If columns(3) <> "" Then
                             Try
                                 ' For example, "20140315" is parsed and shown as a short date. If
                                 ' parsing fails, the raw value stays, so the folder-date fallback
                                 ' below only runs when InstallDate was missing.
-                                Registry(3) = DateTime.ParseExact(Registry(3), "yyyyMMdd", System.Globalization.CultureInfo.InstalledUICulture).ToShortDateString
+                                columns(3) = DateTime.ParseExact(columns(3), "yyyyMMdd", System.Globalization.CultureInfo.InstalledUICulture).ToShortDateString
                             Catch ex As Exception
                             End Try
                         End If
 
-                        If Registry(3) = "" Then
-                            If Registry(1) <> "" Then
+                        If columns(3) = "" Then
+                            If columns(1) <> "" Then
                                 Try
-                                    Dim ditT As New IO.DirectoryInfo(Registry(1))
+                                    Dim dirInfo As New IO.DirectoryInfo(columns(1))
                                     ' The folder creation date is used when the registry gives no
                                     ' install date and the folder exists.
-                                    If ditT.Exists Then Registry(3) = ditT.CreationTime.Date 'folder create date
+                                    If dirInfo.Exists Then columns(3) = dirInfo.CreationTime.Date 'folder create date
                                 Catch ex As Exception
                                 End Try
                             End If
@@ -222,11 +223,11 @@ Public Class GetUninstallerItems
 
                         'End For getting install date if has icon or path of program
 
-                        Registry(4) = ParentRegKey.GetValue("Publisher", "")
-                        Registry(5) = ParentRegKey.GetValue("URLInfoAbout", "")
+                        columns(4) = regSubKey.GetValue("Publisher", "")
+                        columns(5) = regSubKey.GetValue("URLInfoAbout", "")
 
-                        IsMicrosoft = (Registry(5) <> "" AndAlso Registry(5).ToLower.Contains("microsoft.com")) _
-                            OrElse (Registry(0) <> "" AndAlso Registry(0).ToLower.Contains("microsoft.com"))
+                        IsMicrosoft = (columns(5) <> "" AndAlso columns(5).ToLower.Contains("microsoft.com")) _
+                            OrElse (columns(0) <> "" AndAlso columns(0).ToLower.Contains("microsoft.com"))
                         If IsMicrosoft Then
                             ' When ShowMicrosoft is False, Microsoft entries are dropped, unless
                             ' they are hotfixes. A hotfix keeps its hotfix group, because
@@ -237,29 +238,29 @@ Public Class GetUninstallerItems
                             If GroupNameStr = "" Then GroupNameStr = ProgramGroup.lvgMicrosoft.ToString
                         End If
 
-                        Registry(6) = ParentRegKey.GetValue("Version", "")
-                        Registry(7) = ParentRegKey.GetValue("Language", "")
+                        columns(6) = regSubKey.GetValue("Version", "")
+                        columns(7) = regSubKey.GetValue("Language", "")
                         ' Column 8 keeps the raw InstallDate value, while column 3 holds the
                         ' formatted or fallback date.
-                        Registry(8) = ParentRegKey.GetValue("InstallDate", "")
-                        Registry(9) = ParentRegKey.GetValue("Comments", "")
+                        columns(8) = regSubKey.GetValue("InstallDate", "")
+                        columns(9) = regSubKey.GetValue("Comments", "")
 
-                        Registry(11) = ""
-                        Registry(12) = regKey.ToString
-                        Registry(13) = rkeyName
+                        columns(11) = ""
+                        columns(12) = regKey.ToString
+                        columns(13) = rkeyName
 
                         If CurrentStateIs64 Then
-                            Registry(14) = "64-bit"
+                            columns(14) = "64-bit"
                             If GroupNameStr = "" Then GroupNameStr = ProgramGroup.lvg64bit.ToString
                         Else
-                            Registry(14) = "32-bit"
+                            columns(14) = "32-bit"
                             If GroupNameStr = "" Then GroupNameStr = ProgramGroup.lvg32bit.ToString
                         End If
 
 
                         '**********Open Registry Icon
                         Try
-                            Dim LocationS As String = ParentRegKey.GetValue("DisplayIcon", "")
+                            Dim LocationS As String = regSubKey.GetValue("DisplayIcon", "")
                             If LocationS <> "" Then
                                 ' DisplayIcon has the form "path,index". Only the part before the
                                 ' comma is kept, e.g. "C:\App\app.exe,0" becomes "C:\App\app.exe".
@@ -275,9 +276,9 @@ Public Class GetUninstallerItems
                             ' lookup, then the shortcut icon, then the shortcut target, then the
                             ' largest exe in the install folder.
                             If ResolvedPicPath = "" Then
-                                If W7MPCL.MatchExtractGUID.MatchGUID(Registry(13)) Then
+                                If W7MPCL.MatchExtractGUID.MatchGUID(columns(13)) Then
                                     'For guid 
-                                    ResolvedPicPath = FindIcon(Registry(13))
+                                    ResolvedPicPath = FindIcon(columns(13))
                                 End If
                             End If
 
@@ -290,8 +291,8 @@ Public Class GetUninstallerItems
                                 ResolvedPicPath = shc.Path
                             End If
 
-                            If ResolvedPicPath = "" AndAlso Registry(1) <> "" AndAlso IO.Directory.Exists(Registry(1)) Then
-                                ResolvedPicPath = GetFirstInstalledExe(Registry(1))
+                            If ResolvedPicPath = "" AndAlso columns(1) <> "" AndAlso IO.Directory.Exists(columns(1)) Then
+                                ResolvedPicPath = GetFirstInstalledExe(columns(1))
                             End If
                         Catch ex As Exception
                         End Try
@@ -307,7 +308,7 @@ Public Class GetUninstallerItems
                             End Try
                         End If
 
-                        listviewitemData = New ListViewItem(Registry)
+                        listviewitemData = New ListViewItem(columns)
 
                         ' Both image lists get an icon at the same time, so they stay the same
                         ' length and the index taken from imageListName32 is also valid in
@@ -326,8 +327,8 @@ Public Class GetUninstallerItems
                         ' saved list exists and is not empty. On a first run nothing is marked.
                         ' The check is on the lowercased name, which is the same form
                         ' GetInstalledPrograms stores.
-                        If Not RegistrySettings.NotMarkedRed AndAlso lvgs.Count > 0 Then
-                            If Not lvgs.Contains(Registry(0).ToLower) Then
+                        If Not RegistrySettings.NotMarkedRed AndAlso savedPrograms.Count > 0 Then
+                            If Not savedPrograms.Contains(columns(0).ToLower) Then
                                 SetItemForeColor(listviewitemData, True)
                             End If
                         End If
@@ -341,7 +342,7 @@ Public Class GetUninstallerItems
                 Catch ex As Exception
 
                 Finally
-                    If Not ParentRegKey Is Nothing Then ParentRegKey.Close()
+                    If Not regSubKey Is Nothing Then regSubKey.Close()
                 End Try
             Next
 
@@ -364,12 +365,12 @@ Public Class GetUninstallerItems
    Public Sub SetItemColorForAllProgram(ByVal ListViewName As ListView)
         Try
             If Not RegistrySettings.NotMarkedRed Then
-                lvgs = GetInstalledPrograms()
+                savedPrograms = GetInstalledPrograms()
                 For Each item As ListViewItem In ListViewName.Items
                     ' The highlight is recomputed from the saved list; as in ReadKey, an empty
                     ' list marks nothing. When NotMarkedRed is True, every highlight is cleared
                     ' instead.
-                    SetItemForeColor(item, lvgs.Count > 0 AndAlso Not lvgs.Contains(item.Text.ToLower()))
+                    SetItemForeColor(item, savedPrograms.Count > 0 AndAlso Not savedPrograms.Contains(item.Text.ToLower()))
                 Next
             Else
                 For Each item As ListViewItem In ListViewName.Items
