@@ -21,7 +21,7 @@ Public Class GetUninstallerItems
         ' The product name must contain a "-", or index (1) throws here in the constructor. For
         ' example, company "Co" and product "Suite-Cleaner" give
         ' "Software\Co\Suite\Cleaner\UninstalledItems".
-        regkeyname = "Software\" & Trim(My.Application.Info.CompanyName) & "\" & Trim(CStr(My.Application.Info.ProductName).Split("-"c)(0)) & "\" & Trim(CStr(My.Application.Info.ProductName).Split("-"c)(1)) & "\UninstalledItems"
+        regkeyname = "Software\" & Trim(My.Application.Info.CompanyName) & "\" & Trim(My.Application.Info.ProductName.Split("-"c)(0)) & "\" & Trim(My.Application.Info.ProductName.Split("-"c)(1)) & "\UninstalledItems"
     End Sub
 
     Dim Regkey64 As Boolean = False
@@ -161,7 +161,7 @@ Public Class GetUninstallerItems
                             columns(1) = regSubKey.GetValue("InstallLocation", "")
                             ' A location containing "users" is cleared. The path then comes from
                             ' DisplayIcon, the shortcut, or the uninstall command instead.
-                            If columns(1) <> "" AndAlso CStr(columns(1)).ToLower.Contains("users") Then
+                            If columns(1) <> "" AndAlso columns(1).ToLower.Contains("users") Then
                                 columns(1) = ""
                             End If
                             Dim LnkFile As String = FindLnkPathFile(columns(0))
@@ -265,8 +265,7 @@ Public Class GetUninstallerItems
                                 ' DisplayIcon has the form "path,index". Only the part before the
                                 ' comma is kept, e.g. "C:\App\app.exe,0" becomes "C:\App\app.exe".
                                 ' It is used only if that file exists.
-                                Dim array1() As String = LocationS.Split(","c)
-                                LocationS = array1(0)
+                                LocationS = LocationS.Split(","c)(0)
                                 If System.IO.File.Exists(LocationS) Then
                                     ResolvedPicPath = LocationS
                                 End If
@@ -500,7 +499,7 @@ Public Class GetUninstallerItems
     Private Sub GetLinkPaths()
         ShortcutPaths = New ArrayList
         ' The all-users Start Menu first, then the current user's Programs folder.
-        Dim allUsersStartMenuPath As String = (System.Environment.GetFolderPath(Environment.SpecialFolder.CommonStartMenu)).ToString
+        Dim allUsersStartMenuPath As String = System.Environment.GetFolderPath(Environment.SpecialFolder.CommonStartMenu)
         GetLinkPath(allUsersStartMenuPath, "*.lnk")
         Dim CurrentUserspath As String = Environment.ExpandEnvironmentVariables("%APPDATA%") & "\Microsoft\Windows\Start Menu\Programs"
         GetLinkPath(CurrentUserspath, "*.lnk")

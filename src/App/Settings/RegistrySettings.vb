@@ -8,7 +8,7 @@ Namespace App.Settings
         ''' The product name must contain a '-'. Only the parts before the first and second '-' go
         ''' into the path, and without a '-' the index 1 throws when the module is first used.
         ''' </summary>
-        Private ConfigKeyName As String = StringLookup.GetString(12368) & Trim(My.Application.Info.CompanyName) & StringLookup.GetString(3238) & Trim(My.Application.Info.ProductName.ToString.Split("-"c)(0)) & StringLookup.GetString(3238) & Trim(My.Application.Info.ProductName.ToString.Split("-"c)(1))
+        Private ConfigKeyName As String = StringLookup.GetString(12368) & Trim(My.Application.Info.CompanyName) & StringLookup.GetString(3238) & Trim(My.Application.Info.ProductName.Split("-"c)(0)) & StringLookup.GetString(3238) & Trim(My.Application.Info.ProductName.Split("-"c)(1))
         Property NotMarkedRed() As Boolean
             Get
                 Return W7MPCL.MyClsBlnREG_DWORD.RegIsSeted(Microsoft.Win32.Registry.CurrentUser, ConfigKeyName, StringLookup.GetString(12072))
@@ -88,8 +88,7 @@ Namespace App.Settings
 
         Property BackupRegistryDirectory() As String
             Get
-                Dim sValue As String = W7MPCL.MyClsREG_SZ.GetRegValue(Microsoft.Win32.Registry.CurrentUser, ConfigKeyName, StringLookup.GetString(12222), Application.StartupPath)
-                Return sValue
+                Return W7MPCL.MyClsREG_SZ.GetRegValue(Microsoft.Win32.Registry.CurrentUser, ConfigKeyName, StringLookup.GetString(12222), Application.StartupPath)
             End Get
             Set(ByVal value As String)
                 W7MPCL.MyClsREG_SZ.SetRegValue(Microsoft.Win32.Registry.CurrentUser, ConfigKeyName, StringLookup.GetString(12222), value)
@@ -160,7 +159,7 @@ Namespace App.Settings
         ''' </summary>
         Function DeleteRegistryKey(ByVal regstr As String) As Boolean
             Dim hkey As Microsoft.Win32.RegistryKey = Nothing
-            Dim subKey As [String] = ""
+            Dim subKey As String = ""
 
             If regstr.StartsWith(StringLookup.GetString(12269)) Then
                 hkey = Microsoft.Win32.Registry.LocalMachine
