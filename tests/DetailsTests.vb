@@ -22,7 +22,7 @@ Public Class DetailsTests
                     Assert.Equal(Names(main), details.ProgramsComboBox.Items.Cast(Of String))
                     Assert.Equal(beta.Index, details.ProgramsComboBox.SelectedIndex)
                     Assert.Equal(beta.ImageIndex, details.ProgramIconLabel.ImageIndex)
-                    Assert.Equal({"Beta comments", "https://beta.example/about", "2 MB"}, {details.HelpLink.Text, details.AboutLink.Text, details.UpdateLink.Text})
+                    Assert.Equal({"Beta comments", "https://beta.example/about", "2 MB"}, {details.CommentsLink.Text, details.AboutLink.Text, details.SizeLink.Text})
                     Dim expected = main.lvwPrograms.Columns.Cast(Of ColumnHeader).
                         Select(Function(column) column.Text & "=" & beta.SubItems(column.Index).Text).
                         Where(Function(pair) Not pair.EndsWith("="))

@@ -20,12 +20,12 @@ Partial Class frmDetails
     'Jangan dimodifikasi menggunakan editor kode.
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
-        Me.UpdateLink = New System.Windows.Forms.LinkLabel()
-        Me.UpdateCaptionLabel = New System.Windows.Forms.Label()
+        Me.SizeLink = New System.Windows.Forms.LinkLabel()
+        Me.SizeCaptionLabel = New System.Windows.Forms.Label()
         Me.AboutCaptionLabel = New System.Windows.Forms.Label()
-        Me.HelpCaptionLabel = New System.Windows.Forms.Label()
+        Me.CommentsCaptionLabel = New System.Windows.Forms.Label()
         Me.AboutLink = New System.Windows.Forms.LinkLabel()
-        Me.HelpLink = New System.Windows.Forms.LinkLabel()
+        Me.CommentsLink = New System.Windows.Forms.LinkLabel()
         Me.ProgramDetailsList = New System.Windows.Forms.ListView()
         Me.ItemNameHeader = CType(New System.Windows.Forms.ColumnHeader(), System.Windows.Forms.ColumnHeader)
         Me.InformationHeader = CType(New System.Windows.Forms.ColumnHeader(), System.Windows.Forms.ColumnHeader)
@@ -39,26 +39,26 @@ Partial Class frmDetails
         Me.BottomPanel.SuspendLayout()
         Me.SuspendLayout()
         '
-        'UpdateLink
+        'SizeLink
         '
-        Me.UpdateLink.BackColor = System.Drawing.SystemColors.Window
-        Me.UpdateLink.Location = New System.Drawing.Point(119, 147)
-        Me.UpdateLink.Name = "LinkLabel4"
-        Me.UpdateLink.Size = New System.Drawing.Size(454, 21)
-        Me.UpdateLink.TabIndex = 6
-        Me.UpdateLink.TabStop = True
-        Me.UpdateLink.Text = "LinkLabel4"
+        Me.SizeLink.BackColor = System.Drawing.SystemColors.Window
+        Me.SizeLink.Location = New System.Drawing.Point(119, 147)
+        Me.SizeLink.Name = "LinkLabel4"
+        Me.SizeLink.Size = New System.Drawing.Size(454, 21)
+        Me.SizeLink.TabIndex = 6
+        Me.SizeLink.TabStop = True
+        Me.SizeLink.Text = "LinkLabel4"
         '
-        'UpdateCaptionLabel
+        'SizeCaptionLabel
         '
-        Me.UpdateCaptionLabel.AutoSize = True
-        Me.UpdateCaptionLabel.BackColor = System.Drawing.SystemColors.Window
-        Me.UpdateCaptionLabel.Location = New System.Drawing.Point(31, 147)
-        Me.UpdateCaptionLabel.Name = "Label4"
-        Me.UpdateCaptionLabel.Size = New System.Drawing.Size(84, 17)
-        Me.UpdateCaptionLabel.TabIndex = 5
-        Me.UpdateCaptionLabel.Text = "Size Disk"
-        Me.UpdateCaptionLabel.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        Me.SizeCaptionLabel.AutoSize = True
+        Me.SizeCaptionLabel.BackColor = System.Drawing.SystemColors.Window
+        Me.SizeCaptionLabel.Location = New System.Drawing.Point(31, 147)
+        Me.SizeCaptionLabel.Name = "Label4"
+        Me.SizeCaptionLabel.Size = New System.Drawing.Size(84, 17)
+        Me.SizeCaptionLabel.TabIndex = 5
+        Me.SizeCaptionLabel.Text = "Size Disk"
+        Me.SizeCaptionLabel.TextAlign = System.Drawing.ContentAlignment.MiddleRight
         '
         'AboutCaptionLabel
         '
@@ -71,16 +71,16 @@ Partial Class frmDetails
         Me.AboutCaptionLabel.Text = "Publisher"
         Me.AboutCaptionLabel.TextAlign = System.Drawing.ContentAlignment.MiddleRight
         '
-        'HelpCaptionLabel
+        'CommentsCaptionLabel
         '
-        Me.HelpCaptionLabel.AutoSize = True
-        Me.HelpCaptionLabel.BackColor = System.Drawing.SystemColors.Window
-        Me.HelpCaptionLabel.Location = New System.Drawing.Point(47, 89)
-        Me.HelpCaptionLabel.Name = "Label2"
-        Me.HelpCaptionLabel.Size = New System.Drawing.Size(68, 17)
-        Me.HelpCaptionLabel.TabIndex = 1
-        Me.HelpCaptionLabel.Text = "Comments"
-        Me.HelpCaptionLabel.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        Me.CommentsCaptionLabel.AutoSize = True
+        Me.CommentsCaptionLabel.BackColor = System.Drawing.SystemColors.Window
+        Me.CommentsCaptionLabel.Location = New System.Drawing.Point(47, 89)
+        Me.CommentsCaptionLabel.Name = "Label2"
+        Me.CommentsCaptionLabel.Size = New System.Drawing.Size(68, 17)
+        Me.CommentsCaptionLabel.TabIndex = 1
+        Me.CommentsCaptionLabel.Text = "Comments"
+        Me.CommentsCaptionLabel.TextAlign = System.Drawing.ContentAlignment.MiddleRight
         '
         'AboutLink
         '
@@ -92,15 +92,15 @@ Partial Class frmDetails
         Me.AboutLink.TabStop = True
         Me.AboutLink.Text = "LinkLabel4"
         '
-        'HelpLink
+        'CommentsLink
         '
-        Me.HelpLink.BackColor = System.Drawing.SystemColors.Window
-        Me.HelpLink.Location = New System.Drawing.Point(119, 89)
-        Me.HelpLink.Name = "LinkLabel2"
-        Me.HelpLink.Size = New System.Drawing.Size(454, 21)
-        Me.HelpLink.TabIndex = 2
-        Me.HelpLink.TabStop = True
-        Me.HelpLink.Text = "LinkLabel4"
+        Me.CommentsLink.BackColor = System.Drawing.SystemColors.Window
+        Me.CommentsLink.Location = New System.Drawing.Point(119, 89)
+        Me.CommentsLink.Name = "LinkLabel2"
+        Me.CommentsLink.Size = New System.Drawing.Size(454, 21)
+        Me.CommentsLink.TabIndex = 2
+        Me.CommentsLink.TabStop = True
+        Me.CommentsLink.Text = "LinkLabel4"
         '
         'ProgramDetailsList
         '
@@ -195,12 +195,12 @@ Partial Class frmDetails
         Me.CancelButton = Me.CancelActionButton
         Me.ClientSize = New System.Drawing.Size(590, 493)
         Me.Controls.Add(Me.BottomPanel)
-        Me.Controls.Add(Me.UpdateLink)
-        Me.Controls.Add(Me.UpdateCaptionLabel)
+        Me.Controls.Add(Me.SizeLink)
+        Me.Controls.Add(Me.SizeCaptionLabel)
         Me.Controls.Add(Me.AboutCaptionLabel)
-        Me.Controls.Add(Me.HelpCaptionLabel)
+        Me.Controls.Add(Me.CommentsCaptionLabel)
         Me.Controls.Add(Me.AboutLink)
-        Me.Controls.Add(Me.HelpLink)
+        Me.Controls.Add(Me.CommentsLink)
         Me.Controls.Add(Me.ProgramDetailsList)
         Me.Controls.Add(Me.SelectedProgramGroup)
         Me.Font = New System.Drawing.Font("Calibri", 9.5!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(134, Byte))
@@ -219,12 +219,12 @@ Partial Class frmDetails
     End Sub
     Friend WithEvents JumpToRegistryButton As DevComponents.DotNetBar.ButtonX
     Friend WithEvents CancelActionButton As DevComponents.DotNetBar.ButtonX
-    Friend WithEvents UpdateLink As System.Windows.Forms.LinkLabel
-    Friend WithEvents UpdateCaptionLabel As System.Windows.Forms.Label
+    Friend WithEvents SizeLink As System.Windows.Forms.LinkLabel
+    Friend WithEvents SizeCaptionLabel As System.Windows.Forms.Label
     Friend WithEvents AboutCaptionLabel As System.Windows.Forms.Label
-    Friend WithEvents HelpCaptionLabel As System.Windows.Forms.Label
+    Friend WithEvents CommentsCaptionLabel As System.Windows.Forms.Label
     Friend WithEvents AboutLink As System.Windows.Forms.LinkLabel
-    Friend WithEvents HelpLink As System.Windows.Forms.LinkLabel
+    Friend WithEvents CommentsLink As System.Windows.Forms.LinkLabel
     Friend WithEvents ProgramDetailsList As System.Windows.Forms.ListView
     Friend WithEvents ItemNameHeader As System.Windows.Forms.ColumnHeader
     Friend WithEvents InformationHeader As System.Windows.Forms.ColumnHeader

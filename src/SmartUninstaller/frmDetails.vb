@@ -6,7 +6,7 @@ Public Class frmDetails
     Public Shared objFrmMain As frmMain
     Dim objGui As GetUninstallerItems
 
-    Private Sub frmToolProgramDetail_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmDetails_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         W7MPCL.DPI.SetListViewColumnWidth(ProgramDetailsList)
         'set ImageList utk list hasil enumerasi dr semua sub key registry terkait informasi2 program2 yg terinstall
         ProgramIconLabel.ImageList = objFrmMain.imgLst
@@ -26,9 +26,9 @@ Public Class frmDetails
             ProgramIconLabel.ImageIndex = tItem.ImageIndex
             ' Fixed column positions in lvwPrograms: 9 is comments, 5 is the publisher's about
             ' URL, 2 is disk size.
-            HelpLink.Text = tItem.SubItems(9).Text 'get Comments info
+            CommentsLink.Text = tItem.SubItems(9).Text 'get Comments info
             AboutLink.Text = tItem.SubItems(5).Text 'get publisher's page
-            UpdateLink.Text = tItem.SubItems(2).Text 'get Size disk used
+            SizeLink.Text = tItem.SubItems(2).Text 'get Size disk used
             'bersihkan elemen didalam ProgramDetailsList
             ProgramDetailsList.Items.Clear()
             'aktifkan prosedur GetMoreProgramInfo() utk menampilkan infromasi program pada ProgramDetailsList
@@ -74,7 +74,7 @@ Public Class frmDetails
         Me.Close()
     End Sub
 
-    Private Sub llLinks_LinkClicked(ByVal sender As Object, ByVal e As System.EventArgs) Handles UpdateLink.Click, AboutLink.Click, HelpLink.Click
+    Private Sub llLinks_LinkClicked(ByVal sender As Object, ByVal e As System.EventArgs) Handles SizeLink.Click, AboutLink.Click, CommentsLink.Click
         Try
             ' The link text itself is used as the address, and start failures are ignored.
             System.Diagnostics.Process.Start(DirectCast(sender, LinkLabel).Text)
