@@ -188,7 +188,7 @@ Namespace App.Settings
         ''' The key must already exist. OpenSubKey then returns Nothing and the catch returns False.
         ''' Empty data writes nothing but still returns True.
         ''' </summary>
-        Public Function WriteRegistryValue(ByVal regstr As String, ByVal neWdata As String) As Boolean
+        Public Function WriteRegistryValue(ByVal regstr As String, ByVal newData As String) As Boolean
             Try
                 Dim hkey As Microsoft.Win32.RegistryKey = Nothing
                 Dim msubKey As Microsoft.Win32.RegistryKey
@@ -203,8 +203,8 @@ Namespace App.Settings
                 End If
 
                 msubKey = hkey.OpenSubKey(subKey, True)
-                If neWdata <> "" Then
-                    msubKey.SetValue(StringLookup.GetString(12345), neWdata)
+                If newData <> "" Then
+                    msubKey.SetValue(StringLookup.GetString(12345), newData)
                 End If
                 msubKey?.Close()
                 Return True
